@@ -1,0 +1,71 @@
+Option Strict On
+Option Explicit On 
+Option Infer Off
+
+''' <summary>
+''' Barred long-distance prefixes per client, loaded from the STDPrefixes table.
+''' </summary>
+Public Class DSTDPrefixCollection
+    Inherits DPrefixCollectionBase
+
+    '************************************************************************************
+    '*                     PRIVATE STATIC FINAL MEMBERS                                 *
+    '************************************************************************************
+
+    'Constructor properties
+    Private Const TABLE_NAME As String = "STDPrefixes"
+    Private Const SQL_SELECT_COMMAND As String = "SELECT * FROM STDPrefixes"
+
+    '************************************************************************************
+    '*                             PUBLIC PROPERTIES                                    *
+    '************************************************************************************
+
+    Public Default Overloads Property Item(ByVal Index As Integer) As DSTDPrefix
+        Get
+            ' The cast throws InvalidCastException if the list holds anything other than a
+            ' DSTDPrefix.
+            Return CType(List.Item(Index), DSTDPrefix)
+        End Get
+
+        Set(ByVal Value As DSTDPrefix)
+            List.Item(Index) = Value
+        End Set
+    End Property
+
+    '************************************************************************************
+    '*                             PUBLIC METHODS                                      *
+    '************************************************************************************
+
+    Public Overrides Function CreateDItem(ByVal dr As System.Data.DataRow) As DItemBase
+        Return New DSTDPrefix(dr)
+    End Function
+
+
+End Class
+
+''' <summary>
+''' One prefix row. Its fields and checks come from DPrefixItemBase.
+''' </summary>
+Public Class DSTDPrefix
+    Inherits DPrefixItemBase
+
+    '************************************************************************************
+    '*                             CONSTRUCTORS                                         *
+    '************************************************************************************
+
+    Public Sub New(ByRef BarredPrefix As DataRow)
+        MyBase.New(BarredPrefix)
+    End Sub
+
+    Public Overrides Function Clone(ByRef TargetDSTDPrefixCollection As DCollectionBase, ByVal TargetClientID As Integer) As DItemBase
+        Dim NewBarredPrefix As DSTDPrefix
+
+        ' Only ClientID and Prefix are set on the copy, which is created by the target
+        ' collection.
+        NewBarredPrefix = CType(TargetDSTDPrefixCollection.CreateDItem(), DSTDPrefix)
+        NewBarredPrefix.ClientID = TargetClientID
+        NewBarredPrefix.Prefix = Me.Prefix
+        Return NewBarredPrefix
+    End Function
+
+End Class

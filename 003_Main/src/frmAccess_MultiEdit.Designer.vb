@@ -1,0 +1,13 @@
+Partial Public Class frmAccess_MultiEdit
+	Inherits frmAccess
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'frmAccess_MultiEdit
+        '
+    End Sub
+
+End Class

@@ -1,0 +1,61 @@
+Partial Class frmConfig
+    Inherits Series_2000_Controls.frmDialog
+
+    Friend WithEvents lstChannelsUnavailable As System.Windows.Forms.ListBox
+    Friend WithEvents lstChannelsAvailable As System.Windows.Forms.ListBox
+    Friend WithEvents chkScanMute As System.Windows.Forms.CheckBox
+    Friend WithEvents lblScanResumeTimeInfo As System.Windows.Forms.Label
+    Friend WithEvents lblScanDwellInfo As System.Windows.Forms.Label
+    Friend WithEvents lblScanResumeTime As System.Windows.Forms.Label
+    Friend WithEvents lblScanDwell As System.Windows.Forms.Label
+    Friend WithEvents trkScanResumeTime As System.Windows.Forms.TrackBar
+    Friend WithEvents trkScanDwell As System.Windows.Forms.TrackBar
+    Friend WithEvents chkScanOnStartup As System.Windows.Forms.CheckBox
+    Friend WithEvents lblTelcallNumLengthInfo As System.Windows.Forms.Label
+    Friend WithEvents lblTelcallNumLength As System.Windows.Forms.Label
+    Friend WithEvents trkTelcallNumLength As System.Windows.Forms.TrackBar
+    Friend WithEvents lblSTDNumLengthInfo As System.Windows.Forms.Label
+    Friend WithEvents lblSTDNumLength As System.Windows.Forms.Label
+    Friend WithEvents trkSTDNumLength As System.Windows.Forms.TrackBar
+    Friend WithEvents txtPABXPrefix As Series_2000_Controls.NumberBox
+    Friend WithEvents lblPABXPrefix As System.Windows.Forms.Label
+    Friend WithEvents lblHangupCountsInfo As System.Windows.Forms.Label
+    Friend WithEvents lblHangupCounts As System.Windows.Forms.Label
+    Friend WithEvents trkHangupCounts As System.Windows.Forms.TrackBar
+    Friend WithEvents grpCallLength As System.Windows.Forms.GroupBox
+    Friend WithEvents lblCallLengthInfo As System.Windows.Forms.Label
+    Friend WithEvents numCallLength As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkCallLengthLimited As System.Windows.Forms.CheckBox
+    Friend WithEvents lblRingTillAnswerInfo As System.Windows.Forms.Label
+    Friend WithEvents lblRingTillAnswer As System.Windows.Forms.Label
+    Friend WithEvents trkRingTillAnswer As System.Windows.Forms.TrackBar
+    Friend WithEvents lblRingTillHangupInfo As System.Windows.Forms.Label
+    Friend WithEvents lblRingTillHangup As System.Windows.Forms.Label
+    Friend WithEvents trkRingTillHangup As System.Windows.Forms.TrackBar
+    Friend WithEvents chkLineReversal As System.Windows.Forms.CheckBox
+    Friend WithEvents lblWaitForAnswerInfo As System.Windows.Forms.Label
+    Friend WithEvents lblWaitForAnswer As System.Windows.Forms.Label
+    Friend WithEvents trkWaitForAnswer As System.Windows.Forms.TrackBar
+    Friend WithEvents lblWaitForRingInfo As System.Windows.Forms.Label
+    Friend WithEvents lblWaitForRing As System.Windows.Forms.Label
+    Friend WithEvents trkWaitForRing As System.Windows.Forms.TrackBar
+    Friend WithEvents lblDTMFToneLengthInfo As System.Windows.Forms.Label
+    Friend WithEvents lblDTMFToneLength As System.Windows.Forms.Label
+    Friend WithEvents trkDTMFToneLength As System.Windows.Forms.TrackBar
+    Friend WithEvents grpDialToneWait As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDialToneWaitInfo As System.Windows.Forms.Label
+    Friend WithEvents numDialToneWait As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkDialToneWaitEnabled As System.Windows.Forms.CheckBox
+    Friend WithEvents lblDiallingMethod As System.Windows.Forms.Label
+    Friend WithEvents cboDiallingMethod As System.Windows.Forms.ComboBox
+    Friend WithEvents tabPhoneSettings As System.Windows.Forms.TabPage
+    Friend WithEvents tabPrefixes As System.Windows.Forms.TabPage
+    Friend WithEvents dgChannels As Series_2000_Controls.DataGrid
+    Friend WithEvents btnDeleteChannel As System.Windows.Forms.Button
+    Friend WithEvents btnEditChannel As System.Windows.Forms.Button
+    Friend WithEvents btnAddChannel As System.Windows.Forms.Button
+    Friend WithEvents lblChannelCountInfo As System.Windows.Forms.Label
+    Friend WithEvents lblPresetNumberCountInfo As System.Windows.Forms.Label
+    Friend WithEvents btnEditPresetNumber As System.Windows.Forms.Button
+
+End Class

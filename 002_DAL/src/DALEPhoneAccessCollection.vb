@@ -4,6 +4,10 @@ Public Class DALEPhoneAccessCollection
     Const TABLE_NAME As String = "ALEPhoneAccess"
     Const SQL_SELECT_COMMAND As String = "SELECT * FROM ALEPhoneAccess"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
 #Region " Methods "
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
         Dim NewALEPhoneAccess As New DALEPhoneAccessItem(dr)

@@ -4,6 +4,10 @@ Public Class DALETxcvrAccessCollection
     Const TABLE_NAME As String = "ALETxcvrAccess"
     Const SQL_SELECT_COMMAND As String = "SELECT * FROM ALETxcvrAccess"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
         Dim NewALETxcvrAccess As New DALETxcvrAccessItem(dr)
         Return NewALETxcvrAccess

@@ -8,6 +8,9 @@ Public Class DChannelCollection
     Const SQL_SELECT_COMMAND As String = "SELECT * FROM Channel"
 
 #Region " Constructor "
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
 #End Region
 #Region " Properties "
     Public Default Property Item(ByVal Index As Integer) As DChannel

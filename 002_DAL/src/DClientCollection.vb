@@ -16,6 +16,10 @@ Public Class DClientCollection
     Private Const TABLE_NAME As String = "Client"
     Private Const SQL_SELECT_COMMAND As String = "SELECT * FROM Client"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     '************************************************************************************
     '*                             PUBLIC PROPERTIES                                    *
     '************************************************************************************

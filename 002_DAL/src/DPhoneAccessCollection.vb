@@ -114,6 +114,10 @@ Public Class DPhoneAccessCollection
     Private Const TABLE_NAME As String = "PhoneAccess"
     Private Const SQL_SELECT_COMMAND As String = "SELECT * FROM PhoneAccess"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     '************************************************************************************
     '*                              PUBLIC METHODS                                      *
     '************************************************************************************

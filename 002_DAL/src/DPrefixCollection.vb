@@ -6,6 +6,10 @@ Public Class DBarredPrefixCollection
     Const TABLE_NAME As String = "BarredPrefixes"
     Const SQL_SELECT_COMMAND As String = "SELECT * FROM BarredPrefixes"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
 #Region " Properties "
     Public Default Property Item(ByVal Index As Integer) As DBarredPrefix
         Get

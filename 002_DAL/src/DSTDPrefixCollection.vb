@@ -16,6 +16,10 @@ Public Class DSTDPrefixCollection
     Private Const TABLE_NAME As String = "STDPrefixes"
     Private Const SQL_SELECT_COMMAND As String = "SELECT * FROM STDPrefixes"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     '************************************************************************************
     '*                             PUBLIC PROPERTIES                                    *
     '************************************************************************************

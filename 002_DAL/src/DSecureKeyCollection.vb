@@ -15,6 +15,10 @@ Public Class DSecureKeyCollection
     Private Const TABLE_NAME As String = "SecureKey"
     Private Const SQL_SELECT_COMMAND As String = "SELECT * FROM SecureKey"
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     '************************************************************************************
     '*                             PUBLIC PROPERTIES                                    *
     '************************************************************************************

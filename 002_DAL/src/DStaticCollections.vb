@@ -78,6 +78,10 @@ Public Class DTxcvrAccessCollection : Inherits DAccessCollectionBase
     Private Const SQL_SELECT_COMMAND As String = _
         "SELECT * FROM " & TABLE_NAME
 
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
     Public Overloads Overrides Function CreateDItem(ByVal dr As System.Data.DataRow) As DItemBase
         Return New DTxcvrAccessItem(dr)
     End Function
@@ -88,6 +92,10 @@ Public Class DTollFreePrefixCollection : Inherits DPrefixCollectionBase
     Private Const TABLE_NAME As String = "TollFreePrefixes"
     Private Const SQL_SELECT_COMMAND As String = _
         "SELECT * FROM " & TABLE_NAME
+
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
 
     Default Public Shadows Property Item(ByVal Index As Integer) As DTollFreePrefix
         Get
@@ -130,6 +138,10 @@ Public Class DSystemSettingsCollection : Inherits DCollectionBase
     Private Const TABLE_NAME As String = "SystemSettings"
     Private Const SQL_SELECT_COMMAND As String = _
         "SELECT * FROM " & TABLE_NAME
+
+    Public Sub New(ByVal ConnectionString As String)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
 
     Default Public Shadows Property Item(ByVal Index As Integer) As DSystemSettings
         Get

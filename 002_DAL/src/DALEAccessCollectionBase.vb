@@ -10,6 +10,10 @@ Public MustInherit Class DALEAccessCollectionBase
         MyBase.New(ConnectionString, TableName, SQLSelectCommand)
     End Sub
 
+    Public Sub New(ByVal ConnectionString As String, ByRef TableName As String, ByRef SQLSelectCommand As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TableName, SQLSelectCommand, ClientID)
+    End Sub
+
 #End Region
 
 #Region " Properties "

@@ -8,6 +8,10 @@ Public Class DALEPhoneAccessCollection
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
     End Sub
 
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
+    End Sub
+
 #Region " Methods "
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
         Dim NewALEPhoneAccess As New DALEPhoneAccessItem(dr)

@@ -89,6 +89,12 @@ Public MustInherit Class DCollectionBase
         m_da = New System.Data.OleDb.OleDbDataAdapter(cmd)
 
     End Sub
+
+    ' The collection of one client: only the rows with its ClientID are loaded.
+    Public Sub New(ByVal ConnectionString As String, ByRef TableName As String, ByRef SQLSelectCommand As String, ByVal ClientID As Integer)
+        Me.New(ConnectionString, TableName, SQLSelectCommand & " WHERE ClientID = ?")
+        m_da.SelectCommand.Parameters.AddWithValue("ClientID", ClientID)
+    End Sub
 #End Region
 
 #Region "Properties"
@@ -260,6 +266,10 @@ Public MustInherit Class DPrefixCollectionBase
 
     Public Sub New(ByVal ConnectionString As String, ByRef TableName As String, ByRef SQLSelectCommand As String)
         MyBase.New(ConnectionString, TableName, SQLSelectCommand)
+    End Sub
+
+    Public Sub New(ByVal ConnectionString As String, ByRef TableName As String, ByRef SQLSelectCommand As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TableName, SQLSelectCommand, ClientID)
     End Sub
 
     ' Overrides the parent method by sorting the list in ascending order.

@@ -11,6 +11,10 @@ Public Class DChannelCollection
     Public Sub New(ByVal ConnectionString As String)
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
     End Sub
+
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
+    End Sub
 #End Region
 #Region " Properties "
     Public Default Property Item(ByVal Index As Integer) As DChannel

@@ -10,6 +10,10 @@ Public Class DBarredPrefixCollection
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
     End Sub
 
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
+    End Sub
+
 #Region " Properties "
     Public Default Property Item(ByVal Index As Integer) As DBarredPrefix
         Get

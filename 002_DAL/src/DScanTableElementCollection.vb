@@ -20,6 +20,10 @@ Public Class DScanTableElementCollection
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
     End Sub
 
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
+    End Sub
+
     '************************************************************************************
     '*                             PUBLIC PROPERTIES                                    *
     '************************************************************************************

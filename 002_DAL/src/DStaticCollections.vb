@@ -82,6 +82,10 @@ Public Class DTxcvrAccessCollection : Inherits DAccessCollectionBase
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
     End Sub
 
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
+    End Sub
+
     Public Overloads Overrides Function CreateDItem(ByVal dr As System.Data.DataRow) As DItemBase
         Return New DTxcvrAccessItem(dr)
     End Function
@@ -95,6 +99,10 @@ Public Class DTollFreePrefixCollection : Inherits DPrefixCollectionBase
 
     Public Sub New(ByVal ConnectionString As String)
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
     End Sub
 
     Default Public Shadows Property Item(ByVal Index As Integer) As DTollFreePrefix
@@ -141,6 +149,10 @@ Public Class DSystemSettingsCollection : Inherits DCollectionBase
 
     Public Sub New(ByVal ConnectionString As String)
         MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND)
+    End Sub
+
+    Public Sub New(ByVal ConnectionString As String, ByVal ClientID As Integer)
+        MyBase.New(ConnectionString, TABLE_NAME, SQL_SELECT_COMMAND, ClientID)
     End Sub
 
     Default Public Shadows Property Item(ByVal Index As Integer) As DSystemSettings

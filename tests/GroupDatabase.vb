@@ -23,12 +23,16 @@ Public Class GroupDatabase
         End Get
     End Property
 
-    ' The string frmMain.ConstructConnectionString builds, backslash and all.
     Public ReadOnly Property ConnectionString() As String
         Get
-            Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}\{1};Jet OLEDB:Database Password={2}", Directory, Filename, "<DATABASE_PASSWORD>")
+            Return ConnectionStringOf(Directory, Filename)
         End Get
     End Property
+
+    ' The string frmMain.ConstructConnectionString builds, backslash and all.
+    Public Shared Function ConnectionStringOf(ByVal Directory As String, ByVal Filename As String) As String
+        Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}\{1};Jet OLEDB:Database Password={2}", Directory, Filename, "<DATABASE_PASSWORD>")
+    End Function
 
     Public Sub Execute(ByVal Sql As String)
         Using Connection As New SqliteConnection("Data Source=" & FilePath)

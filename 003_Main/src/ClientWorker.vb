@@ -38,7 +38,7 @@ Public Class ClientWorker_Disconnect
 		Me.CurrentTask = "Disconnecting..."
 
 RETRY:
-		If m_com_transport.SendCommand("TC" & vbCr, New String() {}, New String() {"OK" & vbCrLf}, 5000, XON, capture_data) = TransportResultEnum.Ok Then
+		If m_com_transport.SendCommand("TC" & vbCr, New String() {}, New String() {"OK" & vbCrLf}, 5000, XON, capture_data) = TransportResultEnum.TRANSPORTRESULT_OK Then
 			m_com_transport.ClosePort()
 
 			m_com_transport.Connected = False
@@ -163,7 +163,7 @@ Public Class ClientWorker_Connect
 			Dim capture_data As String
 
 			' On failure, kick and cancel are re-enabled so the user can try again or give up.
-			If m_com_transport.SendCommand("ATDT******#;" & vbCr, New String() {"OK" & vbCrLf}, New String() {"OK" & vbCrLf}, 10000, vbCrLf, capture_data) = TransportResultEnum.Ok Then
+			If m_com_transport.SendCommand("ATDT******#;" & vbCr, New String() {"OK" & vbCrLf}, New String() {"OK" & vbCrLf}, 10000, vbCrLf, capture_data) = TransportResultEnum.TRANSPORTRESULT_OK Then
 				m_com_transport.WriteComms("ATDT" & vbCr)
 			Else
 				RaiseEvent AllowKickModemChanged(True)
@@ -211,7 +211,7 @@ Public Class ClientWorker_Connect
 
 			Me.CurrentTask = "Configuring..."
 			For i = 0 To commands.Length - 1
-				If m_com_transport.SendCommand(String.Format("AT{0}" & vbCr, commands(i)), New String() {}, New String() {"OK" & vbCrLf}, 5000, vbCrLf, capture_data) <> TransportResultEnum.Ok Then
+				If m_com_transport.SendCommand(String.Format("AT{0}" & vbCr, commands(i)), New String() {}, New String() {"OK" & vbCrLf}, 5000, vbCrLf, capture_data) <> TransportResultEnum.TRANSPORTRESULT_OK Then
 					' A cancel that makes a command fail closes the port without reporting a
 					' failure.
 					If Me.TaskCancelled = True Then
@@ -243,7 +243,7 @@ Public Class ClientWorker_Connect
 			' An empty string skips the custom initialisation. Retry falls through and the
 			' While sends it again.
 			If m_modem_initialisation_string <> "" Then
-				While m_com_transport.SendCommand(String.Format("{0}" & vbCr, m_modem_initialisation_string), New String() {}, New String() {"OK" & vbCrLf}, 5000, vbCrLf, capture_data) <> TransportResultEnum.Ok
+				While m_com_transport.SendCommand(String.Format("{0}" & vbCr, m_modem_initialisation_string), New String() {}, New String() {"OK" & vbCrLf}, 5000, vbCrLf, capture_data) <> TransportResultEnum.TRANSPORTRESULT_OK
 					Select Case Me.QueryContinue(String.Format("Initialisation Error on COM {0}", m_com_transport.COMPort), New String() {String.Format("No Response from {0} Command", m_modem_initialisation_string)})
 						Case MsgBoxResult.Abort
 							Me.SetTaskAsFailed(String.Format("Initialisation Error on COM {0}", m_com_transport.COMPort), New String() {String.Format("No Response from {0} Command", m_modem_initialisation_string)})
@@ -282,7 +282,7 @@ Public Class ClientWorker_Connect
 			' the modem to command mode after dialling. The call returns Ok when any listed
 			' terminator arrives, so capture_data must be searched to tell CONNECT from the
 			' failure results.
-			If m_com_transport.SendCommand(String.Format("ATDTW{0};" & vbCr, m_phone_number), New String() {"OK" & vbCrLf}, New String() {"CONNECT", "NO CARRIER", "ERROR", "NO DIALTONE", "BUSY", "NO ANSWER"}, 0, vbCrLf, capture_data) = TransportResultEnum.Ok Then
+			If m_com_transport.SendCommand(String.Format("ATDTW{0};" & vbCr, m_phone_number), New String() {"OK" & vbCrLf}, New String() {"CONNECT", "NO CARRIER", "ERROR", "NO DIALTONE", "BUSY", "NO ANSWER"}, 0, vbCrLf, capture_data) = TransportResultEnum.TRANSPORTRESULT_OK Then
 				' CONNECT is tested first. None of the failure strings contains it, so the
 				' order of the later checks does not matter.
 				If capture_data.IndexOf("CONNECT") <> -1 Then
@@ -295,7 +295,7 @@ Public Class ClientWorker_Connect
 
 					m_com_transport.Connected = True
 
-					While m_com_transport.WaitForCommsString(New String() {"CONNECTED" & vbCrLf}, 5000, XON, capture_data) <> TransportResultEnum.Ok
+					While m_com_transport.WaitForCommsString(New String() {"CONNECTED" & vbCrLf}, 5000, XON, capture_data) <> TransportResultEnum.TRANSPORTRESULT_OK
 						targets = New String() {"No Connection message received"}
 
 						Select Case Me.QueryContinue(message, targets)
@@ -322,7 +322,7 @@ Public Class ClientWorker_Connect
 					While True
 						' OK means the PIN was accepted and D0 means it was rejected. Retry
 						' resends the same PIN.
-						If m_com_transport.SendCommand(m_remote_access_pin & vbCr, New String() {}, New String() {"OK" & vbCrLf, "D0" & vbCrLf}, 2000, XON, capture_data) = TransportResultEnum.Ok Then
+						If m_com_transport.SendCommand(m_remote_access_pin & vbCr, New String() {}, New String() {"OK" & vbCrLf, "D0" & vbCrLf}, 2000, XON, capture_data) = TransportResultEnum.TRANSPORTRESULT_OK Then
 							If capture_data.IndexOf("OK") <> -1 Then
 								Exit While
 							ElseIf capture_data.IndexOf("D0") <> -1 Then
@@ -592,12 +592,12 @@ Public Class ClientWorker_Delete
 
 					' Second Pass
 					Select Case m_client_list.SaveChanges()
-						Case DCollectionBase.UpdateEnum.NotPossible
+						Case DCollectionBase.UpdateEnum.UPDATE_FAILED
 							Me.SetTaskAsFailed(String.Format("Cannot Update Group {0}", String.Concat("""", m_group_path, """")), New String() {"Please make sure that the file is not read-only"})
 
 							Return
 
-						Case DCollectionBase.UpdateEnum.NothingToSave
+						Case DCollectionBase.UpdateEnum.UPDATE_NOTHING
 							Me.SetTaskAsFailed(String.Format("Nothing to Update in {0}", String.Concat("""", m_group_path, """")), Nothing)
 
 							Return

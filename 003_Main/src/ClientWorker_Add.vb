@@ -137,7 +137,7 @@ Public Class ClientWorker_Add
             ' The client is saved before any child records are built, because every child
             ' record below is keyed by the client ID found after this save.
             Dim update_changes As DCollectionBase.UpdateEnum = m_d_client_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed( _
                     String.Format("Cannot Update Group {0}", """" & m_group_path & """"), _
                     "Please make sure that the file is not read-only")
@@ -350,42 +350,42 @@ Public Class ClientWorker_Add
 
             'Update the changes
             update_changes = m_d_system_settings_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_preset_number_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_ale_phone_access_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_ale_txcvr_access_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_channel_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_phone_access_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_txcvr_access_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If
             update_changes = m_d_secure_key_list.SaveChanges()
-            If update_changes = DCollectionBase.UpdateEnum.FAILED Then
+            If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 Me.SetTaskAsFailed(error_message_3, suggested_action_3)
                 Exit Try
             End If

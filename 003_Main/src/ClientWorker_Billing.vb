@@ -448,10 +448,41 @@ Public Class ClientWorker_Billing
         Catch e As Exception
             ' Any failure in this method, including dialog, decoding and file errors, is reported
             ' to the caller as CreateBillingException.
-            Throw New CreateBillingException(String.Format("Unable to Create Billing File"))
+            Throw New CreateBillingException(String.Format("Unable to Create Billing File"), Nothing)
         End Try
     End Sub
 
+
+    ''' <summary>
+    ''' Receives the number of calls in the Interconnect's log, then the calls, and writes them
+    ''' to a billing file.
+    ''' </summary>
+    Protected Overrides Sub Start()
+        Dim CountSize, EntrySize, BillingEntries As Integer
+        Dim CountData As String = Nothing
+        Dim BillingData As String = Nothing
+
+        m_warning_list = New ArrayList
+        Try
+            If Not MemoryMap.GetConstant("BILLING_COUNT_SIZE", CountSize) Then Throw New DLLConstantException("BILLING_COUNT_SIZE")
+            If Not MemoryMap.GetConstant("BILLING_ENTRY_SIZE", EntrySize) Then Throw New DLLConstantException("BILLING_ENTRY_SIZE")
+
+            CurrentTask = "Receiving Billing Size..."
+            If Not Start_DownloadData(AddressOf m_com_transport.DownloadBillingSize, CountSize, CountData) Then Return
+            ' The count comes high byte first.
+            For Each CountByte As Char In CountData
+                BillingEntries = BillingEntries * 256 + Asc(CountByte)
+            Next
+
+            CurrentTask = "Receiving Billing Data..."
+            If Not Start_DownloadData(AddressOf m_com_transport.DownloadBillingData, BillingEntries * EntrySize, BillingData) Then Return
+
+            CurrentTask = "Creating Billing File..."
+            CreateBillingFile(BillingData, BillingEntries, New MemoryMap())
+        Catch ex As WorkerException
+            SetTaskAsFailed(ex.ErrorMessage, ex.ErrorSuggestedAction)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Makes up to five download attempts. Returns False on cancellation or after five failures,
@@ -465,7 +496,7 @@ Public Class ClientWorker_Billing
             result = DownloadData(DataSize, RefData)
             ' A success on the fifth attempt leaves retry at 4, so it is not reported as a
             ' failure.
-            If result = Comms.TransportResultEnum.ZALNODOR_TRANSPORT_SUCCESS Then Exit Do
+            If result = Comms.TransportResultEnum.TRANSPORTRESULT_OK Then Exit Do
 
             ' DoEvents lets a cancel request from the UI be seen between attempts.
             retry += 1 : Application.DoEvents()

@@ -155,11 +155,11 @@ Public Class ClientWorker_Clone
 
                 ' save changes to the DAL but do not show a progress dialog
                 Select Case Me.m_d_client_list_target.SaveChanges()
-                    Case DCollectionBase.UpdateEnum.ReadOnly
+                    Case DCollectionBase.UpdateEnum.UPDATE_FAILED
                         Me.SetTaskAsFailed(String.Format("Cannot Update Group {0}", ControlChars.Quote + Me.m_group_path + ControlChars.Quote), New String() {"Please make sure that the file is not read-only"})
                         Return
 
-                    Case DCollectionBase.UpdateEnum.NoChanges
+                    Case DCollectionBase.UpdateEnum.UPDATE_NOTHING
                         Me.SetTaskAsFailed(String.Format("Nothing to Update in {0}", ControlChars.Quote + Me.m_group_path + ControlChars.Quote), Nothing)
                         Return
                 End Select

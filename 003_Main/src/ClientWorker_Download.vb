@@ -1110,6 +1110,72 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 #End Region
 
     ''' <summary>
+    ''' Receives the client, access and secure key images and turns them into the client's rows,
+    ''' which replace the ones it had. Nothing is changed unless all four images arrive.
+    ''' </summary>
+    Protected Overrides Sub Start()
+        Dim E2Size, AccessNumber, AccessEntrySize, SecureKeyNumber, SecureKeyEntrySize As Integer
+        Dim ClientData As String = Nothing
+        Dim PhoneAccessData As String = Nothing
+        Dim TxcvrAccessData As String = Nothing
+        Dim SecureKeyData As String = Nothing
+
+        Me.m_warning_list = New ArrayList
+        Try
+            Me.CurrentTask = "Constructing Data..."
+            Me.m_d_system_settings_list = New DAL.DSystemSettingsCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_barred_prefixes_list = New DAL.DBarredPrefixCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_toll_free_prefixes_list = New DAL.DTollFreePrefixCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_std_prefixes_list = New DAL.DSTDPrefixCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_ale_phone_access_list = New DAL.DALEPhoneAccessCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_ale_txcvr_access_list = New DAL.DALETxcvrAccessCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_channel_list = New DAL.DChannelCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_scan_table_element_list = New DAL.DScanTableElementCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_preset_number_list = New DAL.DPresetNumberCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_phone_access_list = New DAL.DPhoneAccessCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_txcvr_access_list = New DAL.DTxcvrAccessCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_d_secure_key_list = New DAL.DSecureKeyCollection(Me.m_client_list.ConnectionString, Me.m_client.ID)
+            Me.m_config_worker = New ConfigWorker_Populate("", Me.m_client_list.ConnectionString, Me.m_client, Me.m_d_system_settings_list, Me.m_d_barred_prefixes_list, Me.m_d_toll_free_prefixes_list, Me.m_d_std_prefixes_list, Me.m_d_ale_phone_access_list, Me.m_d_ale_txcvr_access_list, Me.m_d_channel_list, Me.m_d_scan_table_element_list, Me.m_d_preset_number_list, Me.m_d_phone_access_list, Me.m_d_txcvr_access_list, Me.m_d_secure_key_list)
+            Me.m_config_worker.DoWork()
+            If Me.m_config_worker.TaskFailed Then
+                Me.SetTaskAsFailed(Me.m_config_worker.ErrorMessage, Me.m_config_worker.ErrorSuggestedAction)
+                Return
+            End If
+            If Me.TaskCancelled Then Return
+
+            If Not MemoryMap.GetConstant("E2_SIZE", E2Size) Then Throw New DLLConstantException("E2_SIZE")
+            If Not MemoryMap.GetConstant("ACCESS_NUMBER", AccessNumber) Then Throw New DLLConstantException("ACCESS_NUMBER")
+            If Not MemoryMap.GetConstant("ACCESS_ENTRY_SIZE", AccessEntrySize) Then Throw New DLLConstantException("ACCESS_ENTRY_SIZE")
+            If Not MemoryMap.GetConstant("SECURE_ID_NUMBER", SecureKeyNumber) Then Throw New DLLConstantException("SECURE_ID_NUMBER")
+            If Not MemoryMap.GetConstant("SECURE_ID_ENTRY_SIZE", SecureKeyEntrySize) Then Throw New DLLConstantException("SECURE_ID_ENTRY_SIZE")
+
+            Me.CurrentTask = "Receiving Client Data..."
+            If Not Start_DownloadData(AddressOf Me.m_com_transport.DownloadClientData, E2Size, ClientData) Then Return
+            Me.CurrentTask = "Receiving Phone Access Data..."
+            If Not Start_DownloadData(AddressOf Me.m_com_transport.DownloadPhoneAccessData, AccessNumber * AccessEntrySize, PhoneAccessData) Then Return
+            Me.CurrentTask = "Receiving Txcvr Access Data..."
+            If Not Start_DownloadData(AddressOf Me.m_com_transport.DownloadTxcvrAccessData, AccessNumber * AccessEntrySize, TxcvrAccessData) Then Return
+            Me.CurrentTask = "Receiving Secure Key Data..."
+            If Not Start_DownloadData(AddressOf Me.m_com_transport.DownloadSecureKeyData, SecureKeyNumber * SecureKeyEntrySize, SecureKeyData) Then Return
+
+            Me.AllowCancel = False
+            Me.CurrentTask = "Updating Group..."
+            ' The rows received replace the client's own; its settings row is updated in place.
+            For Each List As DAL.DCollectionBase In New DAL.DCollectionBase() {Me.m_d_barred_prefixes_list, Me.m_d_toll_free_prefixes_list, Me.m_d_std_prefixes_list, Me.m_d_ale_phone_access_list, Me.m_d_ale_txcvr_access_list, Me.m_d_channel_list, Me.m_d_scan_table_element_list, Me.m_d_preset_number_list, Me.m_d_phone_access_list, Me.m_d_txcvr_access_list, Me.m_d_secure_key_list}
+                For Each Item As DAL.DItemBase In List
+                    Item.Delete()
+                Next
+            Next
+            CreateDALClient(ClientData, New MemoryMap(), Me.m_client)
+            CreateDALAccess(PhoneAccessData, New MemoryMap(), Me.m_client, Me.m_d_phone_access_list)
+            CreateDALAccess(TxcvrAccessData, New MemoryMap(), Me.m_client, Me.m_d_txcvr_access_list)
+            CreateDALSecureKey(SecureKeyData, New MemoryMap(), Me.m_client, Me.m_d_secure_key_list)
+        Catch ex As Series_2000_Controls.WorkerException
+            Me.SetTaskAsFailed(ex.ErrorMessage, ex.ErrorSuggestedAction)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Runs one download, retrying until it succeeds, five attempts fail, or the user cancels.
     ''' Returns True only on success without a cancel. RefData receives the downloaded data.
     ''' </summary>
@@ -1133,16 +1199,16 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             ' Any result other than OK counts as a failed attempt. A result not listed here
             ' fails without a message.
             Select Case res
-                Case TransportResultEnum.OK
+                Case TransportResultEnum.TRANSPORTRESULT_OK
                     Exit Do
 
-                Case TransportResultEnum.ComportFailure
+                Case TransportResultEnum.TRANSPORTRESULT_ERROR_COM
                     Me.CurrentResult = ("-> Comms Failure")
 
-                Case TransportResultEnum.ChecksumFailure
+                Case TransportResultEnum.TRANSPORTRESULT_ERROR_CHKSUM
                     Me.CurrentResult = ("-> Checksum Error")
 
-                Case TransportResultEnum.TimeoutFailure
+                Case TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT
                     Me.CurrentResult = ("-> Comms Timeout")
 
             End Select
@@ -1168,7 +1234,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 
         If retries = 5 Then
             Me.SetTaskAsFailed( _
-                    String.Format("Communications Error on {0}", m_com_transport.COMPassThroughPort(m_com_transport.IsPassThrough)), _
+                    String.Format("Communications Error on COM {0}", m_com_transport.COMPort), _
                     New String() { _
                         "Please check that the port is not in use by another program", _
                         "Please check the physical connection"})

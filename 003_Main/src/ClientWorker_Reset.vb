@@ -46,7 +46,7 @@ Public Class ClientWorker_Reset
         Do
             Dim result As Comms.TransportResultEnum = SendCommand()
 
-            If (result = Comms.TransportResultEnum.SUCCESS) Then Exit Do
+            If (result = Comms.TransportResultEnum.TRANSPORTRESULT_OK) Then Exit Do
 
             ' Add to the number of retires
             command_retries += 1
@@ -89,6 +89,18 @@ Public Class ClientWorker_Reset
 
     End Function
 
+#End Region
+
+#Region "Start"
+    ''' <summary>
+    ''' Erases the Interconnect's call log.
+    ''' </summary>
+    Protected Overrides Sub Start()
+
+        CurrentTask = "Resetting Billing Data..."
+        Start_SendCommand(AddressOf m_com_transport.ResetBillingData)
+
+    End Sub
 #End Region
 
 End Class

@@ -54,6 +54,9 @@ Public Class ClientWorker_Upload
 
     Dim m_data As String
 
+    ' Bytes written to the port at a time during an upload.
+    Private Const PACKET_SIZE As Integer = 64
+
     ''' <summary>
     ''' These three handlers pass the config worker's cancel, percent and task changes on to
     ''' this worker, so its listeners see a single progress stream.
@@ -805,6 +808,59 @@ Public Class ClientWorker_Upload
     End Sub
 
     ''' <summary>
+    ''' Loads the client's lists, builds the client, access and secure key images from them and
+    ''' sends them, then sets the Interconnect's clock.
+    ''' </summary>
+    Protected Overrides Sub Start()
+        Dim ClientData As String = Nothing
+        Dim PhoneAccessData As String = Nothing
+        Dim TxcvrAccessData As String = Nothing
+        Dim SecureKeyData As String = Nothing
+
+        m_warning_list = New ArrayList
+        Try
+            CurrentTask = "Constructing Data..."
+            m_d_system_settings_list = New DSystemSettingsCollection(m_connection, m_d_client.ID)
+            m_d_barred_prefixes_list = New DBarredPrefixCollection(m_connection, m_d_client.ID)
+            m_d_toll_free_prefixes_list = New DTollFreePrefixCollection(m_connection, m_d_client.ID)
+            m_d_std_prefixes_list = New DSTDPrefixCollection(m_connection, m_d_client.ID)
+            m_d_ale_phone_access_list = New DALEPhoneAccessCollection(m_connection, m_d_client.ID)
+            m_d_ale_txcvr_access_list = New DALETxcvrAccessCollection(m_connection, m_d_client.ID)
+            m_d_channel_list = New DChannelCollection(m_connection, m_d_client.ID)
+            m_d_scan_table_element_list = New DScanTableElementCollection(m_connection, m_d_client.ID)
+            m_d_preset_number_list = New DPresetNumberCollection(m_connection, m_d_client.ID)
+            m_d_phone_access_list = New DPhoneAccessCollection(m_connection, m_d_client.ID)
+            m_d_txcvr_access_list = New DTxcvrAccessCollection(m_connection, m_d_client.ID)
+            m_d_secure_key_list = New DSecureKeyCollection(m_connection, m_d_client.ID)
+            m_config_worker = New ConfigWorker_Populate("", m_connection, m_d_client, m_d_system_settings_list, m_d_barred_prefixes_list, m_d_toll_free_prefixes_list, m_d_std_prefixes_list, m_d_ale_phone_access_list, m_d_ale_txcvr_access_list, m_d_channel_list, m_d_scan_table_element_list, m_d_preset_number_list, m_d_phone_access_list, m_d_txcvr_access_list, m_d_secure_key_list)
+            m_config_worker.DoWork()
+            If m_config_worker.TaskFailed Then
+                SetTaskAsFailed(m_config_worker.ErrorMessage, m_config_worker.ErrorSuggestedAction)
+                Return
+            End If
+            If TaskCancelled Then Return
+
+            ConstructClientData(ClientData, New MemoryMap(), m_d_client)
+            ConstructAccessData(PhoneAccessData, New MemoryMap(), m_d_client, m_d_phone_access_list)
+            ConstructAccessData(TxcvrAccessData, New MemoryMap(), m_d_client, m_d_txcvr_access_list)
+            ConstructSecureKeyData(SecureKeyData, New MemoryMap(), m_d_client, m_d_secure_key_list)
+
+            CurrentTask = "Sending Client Data..."
+            If Not Start_UploadData(AddressOf m_com_transport.UploadClientData, ClientData, PACKET_SIZE) Then Return
+            CurrentTask = "Sending Phone Access Data..."
+            If Not Start_UploadData(AddressOf m_com_transport.UploadPhoneAccessData, PhoneAccessData, PACKET_SIZE) Then Return
+            CurrentTask = "Sending Txcvr Access Data..."
+            If Not Start_UploadData(AddressOf m_com_transport.UploadTxcvrAccessData, TxcvrAccessData, PACKET_SIZE) Then Return
+            CurrentTask = "Sending Secure Key Data..."
+            If Not Start_UploadData(AddressOf m_com_transport.UploadSecureKeyData, SecureKeyData, PACKET_SIZE) Then Return
+            CurrentTask = "Sending Time and Date..."
+            Start_SendCommand(AddressOf m_com_transport.SendTimeDate, True)
+        Catch ex As Series_2000_Controls.WorkerException
+            SetTaskAsFailed(ex.ErrorMessage, ex.ErrorSuggestedAction)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Sends Data with up to five attempts and waits about one second after each failure.
     ''' Returns False on cancellation or on the final failure, and only the final failure marks
     ''' the task as failed.
@@ -827,10 +883,10 @@ Public Class ClientWorker_Upload
         IntLoop = 0
         Do While (IntLoop < 5)
             TransportResult = UploadData(Data, PacketSize)
-            If (TransportResult <> TransportResultEnum.Success) Then
-                If (TransportResult = TransportResultEnum.ChecksumFailure) Then
+            If (TransportResult <> TransportResultEnum.TRANSPORTRESULT_OK) Then
+                If (TransportResult = TransportResultEnum.TRANSPORTRESULT_ERROR_CHKSUM) Then
                     CurrentResult = "-> Checksum Error"
-                ElseIf (TransportResult = TransportResultEnum.TimeoutFailure) Then
+                ElseIf (TransportResult = TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT) Then
                     CurrentResult = "-> Comms Timeout"
                 Else
                     CurrentResult = "-> Comms Failure"
@@ -882,7 +938,7 @@ Public Class ClientWorker_Upload
 
         IntLoop = 0
         Do While (IntLoop < 5)
-            If (SendCommand() = TransportResultEnum.Success) Then
+            If (SendCommand() = TransportResultEnum.TRANSPORTRESULT_OK) Then
                 Exit Do
             Else
                 IntLoop = IntLoop + 1

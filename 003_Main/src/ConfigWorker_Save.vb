@@ -116,8 +116,8 @@ Public Class ConfigWorker_Save
             ' 1. zones - done by the controls
 
             ' 2. system settings
-            If m_d_system_settings_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
-                ' Only UpdateEnum.None counts as a failure, and any other result moves on to the
+            If m_d_system_settings_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
+                ' Only UpdateEnum.UPDATE_FAILED counts as a failure, and any other result moves on to the
                 ' next collection. Collections saved earlier stay saved, later ones are not
                 ' attempted, and the percentage stays at its last value.
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
@@ -130,7 +130,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 3. Barred Prefixes
-            If m_d_barred_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_barred_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -138,7 +138,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 4. Toll Free Prefixes
-            If m_d_toll_free_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_toll_free_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -146,7 +146,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 5. STD Prefixes
-            If m_d_std_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_std_prefixes_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -154,7 +154,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 6. ALE Phone Access
-            If m_d_ale_phone_access_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_ale_phone_access_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -162,7 +162,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 7. ALE Txcvr Access
-            If m_d_ale_txcvr_access_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_ale_txcvr_access_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -170,7 +170,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 8. Channels
-            If m_d_channel_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_channel_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -178,7 +178,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 9. Scan Table Elements
-            If m_d_scan_table_element_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_scan_table_element_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -186,7 +186,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 10. Scan Preset numbers
-            If m_d_preset_number_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_preset_number_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -194,7 +194,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 11. Phone Access
-            If m_d_phone_access_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_phone_access_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -202,7 +202,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 12. Txcvr Access
-            If m_d_txcvr_access_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_txcvr_access_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else
@@ -210,7 +210,7 @@ Public Class ConfigWorker_Save
             End If
 
             ' 13. Secure Keys
-            If m_d_secure_key_list.SaveChanges() = DCollectionBase.UpdateEnum.None Then
+            If m_d_secure_key_list.SaveChanges() = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                 MyBase.SetTaskAsFailed(error_message, suggested_actions)
                 Exit Sub
             Else

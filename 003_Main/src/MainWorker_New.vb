@@ -73,7 +73,7 @@ Public Class MainWorker_New
         ' Perform the main worker's task
         m_main_worker.DoWork()
         ' Check if the task has failed
-        If MyBase.TaskFailed = True Then MyBase.SetTaskAsFailed(m_main_worker.ErrorMessage, m_main_worker.ErrorSuggestedAction)
+        If m_main_worker.TaskFailed = True Then MyBase.SetTaskAsFailed(m_main_worker.ErrorMessage, m_main_worker.ErrorSuggestedAction)
         ' Update the percentage
         MyBase.PercentComplete = 100
       Catch Ex As Exception

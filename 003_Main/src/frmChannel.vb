@@ -126,27 +126,27 @@ Public Class frmChannel
     Public Property Power() As PowerEnum
         Get
             ' Matches on the Name of the last checked button, so renaming a radio button makes
-            ' this return NOTSET.
+            ' this return POWER_UNDEFINED.
             Select Case m_power_selected
                 Case "radLow"
-                    Return PowerEnum.LOW
+                    Return PowerEnum.POWER_LOW
                 Case "radMedium"
-                    Return PowerEnum.MEDIUM
+                    Return PowerEnum.POWER_MEDIUM
                 Case "radHigh"
-                    Return PowerEnum.HIGH
+                    Return PowerEnum.POWER_HIGH
                 Case Else
-                    Return PowerEnum.NOTSET
+                    Return PowerEnum.POWER_UNDEFINED
             End Select
         End Get
         Set(ByVal Value As PowerEnum)
             ' PerformClick sends the selection through the same CheckedChanged handler as a user
-            ' click. A value with no case, such as NOTSET, leaves the current selection unchanged.
+            ' click. A value with no case, such as POWER_UNDEFINED, leaves the current selection unchanged.
             Select Case Value
-                Case PowerEnum.LOW
+                Case PowerEnum.POWER_LOW
                     radLow.PerformClick()
-                Case PowerEnum.MEDIUM
+                Case PowerEnum.POWER_MEDIUM
                     radMedium.PerformClick()
-                Case PowerEnum.HIGH
+                Case PowerEnum.POWER_HIGH
                     radHigh.PerformClick()
             End Select
         End Set
@@ -161,18 +161,18 @@ Public Class frmChannel
         Get
             Select Case m_antenna_selected
                 Case "radAnt1"
-                    Return AntennaEnum.ANT1
+                    Return AntennaEnum.ANT_1
                 Case "radAnt2"
-                    Return AntennaEnum.ANT2
+                    Return AntennaEnum.ANT_2
                 Case Else
-                    Return AntennaEnum.NOTSET
+                    Return AntennaEnum.ANT_UNDEFINED
             End Select
         End Get
         Set(ByVal Value As AntennaEnum)
             Select Case Value
-                Case AntennaEnum.ANT1
+                Case AntennaEnum.ANT_1
                     radAnt1.PerformClick()
-                Case AntennaEnum.ANT2
+                Case AntennaEnum.ANT_2
                     radAnt2.PerformClick()
             End Select
         End Set
@@ -187,22 +187,22 @@ Public Class frmChannel
         Get
             Select Case m_selcallformat_selected
                 Case "radInternational"
-                    Return SelcallTypeEnum.NATO
+                    Return SelcallTypeEnum.SELCALLTYPE_INTERNATIONAL
                 Case "radCCIR"
-                    Return SelcallTypeEnum.CCIR
+                    Return SelcallTypeEnum.SELCALLTYPE_CCIR
                 Case "radOEM"
-                    Return SelcallTypeEnum.OEM
+                    Return SelcallTypeEnum.SELCALLTYPE_OEM
                 Case Else
-                    Return SelcallTypeEnum.NOTSET
+                    Return SelcallTypeEnum.SELCALLTYPE_UNDEFINED
             End Select
         End Get
         Set(ByVal Value As SelcallTypeEnum)
             Select Case Value
-                Case SelcallTypeEnum.NATO
+                Case SelcallTypeEnum.SELCALLTYPE_INTERNATIONAL
                     radInternational.PerformClick()
-                Case SelcallTypeEnum.CCIR
+                Case SelcallTypeEnum.SELCALLTYPE_CCIR
                     radCCIR.PerformClick()
-                Case SelcallTypeEnum.OEM
+                Case SelcallTypeEnum.SELCALLTYPE_OEM
                     radOEM.PerformClick()
             End Select
         End Set
@@ -216,7 +216,7 @@ Public Class frmChannel
     Private m_d_channel_default As DAL.DChannel         ' Default channel
     ''' <summary>
     ''' These hold the Name of the checked radio button in each group. They stay Nothing until a
-    ''' button is checked, and the getters then return NOTSET.
+    ''' button is checked, and the getters then return the UNDEFINED values.
     ''' </summary>
     Private m_power_selected As String                  ' Power Radio Button Selected
     Private m_antenna_selected As String                ' Antenna Radio Button Selected
@@ -551,7 +551,7 @@ Public Class frmChannel
         Power = m_d_channel_default.PowerSelect
 
         For Each d_channel In m_d_channel_list_selected
-            ' If the default channel's power is NOTSET, nothing is clicked and Power stays NOTSET,
+            ' If the default channel's power is undefined, nothing is clicked and Power stays POWER_UNDEFINED,
             ' so any channel with a set power disables the group.
             If d_channel.PowerSelect <> Power Then
                 grpPower.Enabled = False

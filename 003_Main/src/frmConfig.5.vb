@@ -370,9 +370,9 @@ Partial Public Class frmConfig
         ' Check for a map file mismatch
         Dim l_read_valid As Boolean
         ' A list that needs refactoring is refactored with the client ID before the grid is bound.
-        ' An Invalid Mapping error is reported whatever Refactor returns.
+        ' An Invalid Mapping error is reported once the list is repaired.
         If m_d_preset_number_list.RefactorRequired() Then
-            l_read_valid = m_d_preset_number_list.Refactor(m_d_client.ID)
+            m_d_preset_number_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabPresetNumbers.Text & " Tab", "Invalid Mapping", Nothing))
         End If
 
@@ -608,7 +608,7 @@ Partial Public Class frmConfig
         ' Check for a map file mismatch
         Dim l_read_valid As Boolean
         If m_d_phone_access_list.RefactorRequired() Then
-            l_read_valid = m_d_phone_access_list.Refactor(m_d_client.ID)
+            m_d_phone_access_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabPhoneAccess.Text & " Tab", "Invalid Mapping", Nothing))
         End If
 
@@ -661,7 +661,7 @@ Partial Public Class frmConfig
         ' Check for a map file mismatch
         Dim l_read_valid As Boolean
         If m_d_txcvr_access_list.RefactorRequired() Then
-            l_read_valid = m_d_txcvr_access_list.Refactor(m_d_client.ID)
+            m_d_txcvr_access_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabTxcvrAccess.Text & " Tab", "Invalid Mapping", Nothing))
         End If
 
@@ -716,7 +716,7 @@ Partial Public Class frmConfig
         ' Check for a map file mismatch
         Dim l_read_valid As Boolean
         If m_d_secure_key_list.RefactorRequired() Then
-            l_read_valid = m_d_secure_key_list.Refactor(m_d_client.ID)
+            m_d_secure_key_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabSecureKeys.Text & " Tab", "Invalid Mapping", Nothing))
         End If
 

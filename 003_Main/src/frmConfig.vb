@@ -71,13 +71,13 @@ Partial Public Class frmConfig
     Friend WithEvents btnAddToScanTable As System.Windows.Forms.Button
     Friend WithEvents dgPresetNumbers As Series_2000_Controls.DataGrid
     Friend WithEvents lblSTDPrefixes As System.Windows.Forms.Label
-    Friend WithEvents lstSTDPrefixes As System.Windows.Forms.ListBox
+    Friend WithEvents lstSTDPrefixes As ListBox
     Friend WithEvents lblTollFreePrefixes As System.Windows.Forms.Label
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents lstTollFreePrefixes As System.Windows.Forms.ListBox
+    Friend WithEvents lstTollFreePrefixes As ListBox
     Friend WithEvents btnOK As System.Windows.Forms.Button
     Friend WithEvents lblBarredPrefixes As System.Windows.Forms.Label
-    Friend WithEvents lstBarredPrefixes As System.Windows.Forms.ListBox
+    Friend WithEvents lstBarredPrefixes As ListBox
     Friend WithEvents btnDeleteSTDPrefix As System.Windows.Forms.Button
     Friend WithEvents btnAddSTDPrefix As System.Windows.Forms.Button
     Friend WithEvents btnDeleteTollFreePrefix As System.Windows.Forms.Button

@@ -1456,7 +1456,7 @@ Public Class frmMain
     ''' <summary>
     ''' Raised by m_config_form with a client ID and time. The form sits in a WithEvents field,
     ''' so this handler attaches when the form is assigned. Only the first client with a
-    ''' matching ID is updated, and a NoChanges result is reported as a failed update of the
+    ''' matching ID is updated, and an UPDATE_FAILED result is reported as a failed update of the
     ''' group file.
     ''' </summary>
     Private Sub m_config_form_ConfigModified(ByVal ClientID As Integer, ByVal DateModified As DateTime) _
@@ -1473,7 +1473,7 @@ Public Class frmMain
 
                 ' save the changes
                 UpdateStatus = m_d_client_list.SaveChanges()
-                If UpdateStatus = DCollectionBase.UpdateEnum.NoChanges Then
+                If UpdateStatus = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
                     DisplayError("Update Group", String.Format("Cannot Update Group {0}", """" & m_group_filename & """"), "Please make sure that the file is not read-only")
                 End If
                 Exit For
@@ -1684,6 +1684,59 @@ Public Class frmMain
             End If
 
         End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Dials the current row's client through the modem and sends its remote access PIN. On
+    ''' success the grid stays disabled until DisconnectClient or a lost carrier enables it.
+    ''' </summary>
+    Private Sub ConnectClient()
+
+        ' only a modem can connect
+        If Not TypeOf m_com_transport Is ModemTransport Then
+            Exit Sub
+        End If
+
+        ' setup variables
+        Dim ErrorMessage As String = Nothing
+        Dim ErrorDetails() As String = Nothing
+
+        ' exit if we are not ready to connect
+        If Not m_com_transport.ValidateTransport(ErrorMessage, ErrorDetails) Then
+            DisplayError("Client Connect Error", ErrorMessage, ErrorDetails)
+            Exit Sub
+
+        Else
+
+            ' assign variables
+            Dim Client As DClient = m_d_client_list(dgClients.CurrentRowIndex)
+            Dim Worker As ClientWorker_Connect
+            Dim Dialog As frmConnect
+
+            ' connect client
+            Worker = New ClientWorker_Connect("Client Connect", m_com_port, m_com_transport, m_modem_initialisation_string, Client.PhoneNumber, String.Format("{0:D4}", Client.RemoteAccessPin))
+            m_com_transport.SetTaskCancelledDelegate(New ComTransport.TaskCancelledDelegate(AddressOf Worker.IsTaskCancelled))
+            Dialog = New frmConnect(Worker)
+            Dialog.ShowDialog(Me)
+
+            ' do not process worker results if cancelled
+            If Not Worker.TaskCancelled Then
+                If Worker.TaskFailed Then
+                    DisplayError("Client Connect Error", Worker.ErrorMessage, Worker.ErrorSuggestedAction)
+                Else
+
+                    ' update the GUI
+                    Me.Text &= String.Format(" - Connected to {0}", Client.Name)
+                    dgClients.Enabled = False
+
+                End If
+            End If
+
+        End If
+
+        ' update GUI
+        UpdateGUI()
 
     End Sub
 

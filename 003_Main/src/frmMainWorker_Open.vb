@@ -34,8 +34,8 @@ Public Class frmMainWorker_Open
       System.IO.File.SetAttributes(m_group_path, IO.FileAttributes.Normal)
       ' Create a new client list and load it
       m_client_list = New DAL.DClientCollection(m_connection_string)
-      ' ClientList stays Nothing if construction or loading throws.
-      m_client_list.Load()
+      ' A file that does not load as a group fails as one that cannot be opened.
+      If Not m_client_list.Load() Then Throw New IO.InvalidDataException(m_group_path)
       ' Set the progress bar and current task
       MyBase.PercentComplete = 100
       If TaskCancelled Then Exit Sub

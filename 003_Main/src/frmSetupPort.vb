@@ -203,6 +203,10 @@ Public Class frmSetupPort
 
     Private m_com_port As Integer
     Private ConnectionTypes() As String = New String() {"RS232", "Modem"}
+    Private Enum eConnectionType
+        RS232
+        Modem
+    End Enum
     Private Const PREFIX_COMM_STRING As String = "COM"
 
     ' com port search

@@ -92,7 +92,7 @@ Public MustInherit Class Worker
 
     Public Sub SetTaskAsFailed( _
         ByVal ErrorMessage As String, _
-        ByVal ErrorSuggestedAction() As String)
+        ByVal ParamArray ErrorSuggestedAction() As String)
         m_error_message = ErrorMessage
         m_error_suggested_action = ErrorSuggestedAction
         ' Set after the message and actions, so both are already stored by the time TaskFailed

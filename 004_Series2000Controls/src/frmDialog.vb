@@ -22,7 +22,7 @@ Partial Public Class frmDialog
     Protected Sub DisplayError( _
         ByVal Title As String, _
         ByVal Message As String, _
-        ByVal SpecificErrors() As String)
+        ByVal ParamArray SpecificErrors() As String)
         Dim intIndex As Integer
         If SpecificErrors IsNot Nothing Then
             ' An empty array adds only this line break.

@@ -22,6 +22,12 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
     Private m_line As Integer
     Private m_line_list As ArrayList
 
+    Public Sub New(ByVal DocumentName As String, ByVal PageSettings As PageSettings)
+        MyBase.New()
+        Me.DocumentName = DocumentName
+        Me.DefaultPageSettings = PageSettings
+    End Sub
+
     Protected Sub AddLine(ByVal Line As String)
         m_line_list.Add(Line)
     End Sub

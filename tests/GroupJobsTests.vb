@@ -1,0 +1,73 @@
+Imports Main
+Imports Tools
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class GroupJobsTests
+
+    <Fact>
+    Public Sub NewGroupIsAnEmptyCopyOfTheTemplate()
+        Dim Group As New GroupDatabase()
+        Dim Worker As New MainWorker_New("New Group", GroupDatabase.ApplicationPath, Group.Directory & "\new.bsg", GroupDatabase.ConnectionStringOf(Group.Directory, "new.bsg"))
+        Worker.DoWork()
+        Assert.False(Worker.TaskFailed)
+        Assert.Equal(0, Worker.OpenGroupWorker.ClientList.Count)
+
+        Dim NoTemplate As New MainWorker_New("New Group", Group.Directory, Group.Directory & "\other.bsg", GroupDatabase.ConnectionStringOf(Group.Directory, "other.bsg"))
+        NoTemplate.DoWork()
+        Assert.True(NoTemplate.TaskFailed)
+        Assert.StartsWith("Cannot Find ", NoTemplate.ErrorMessage)
+    End Sub
+
+    <Fact>
+    Public Sub OpenGroupLoadsAGroupAndRefusesAnyOtherFile()
+        Dim Group As New GroupDatabase()
+        Dim Worker As New frmMainWorker_Open("Open Group", Group.Directory & "\" & Group.Filename, Group.ConnectionString)
+        Worker.DoWork()
+        Assert.False(Worker.TaskFailed)
+        Assert.NotNull(Worker.ClientList)
+
+        IO.File.WriteAllText(Group.FilePath, "not a group")
+        Dim NotAGroup As New frmMainWorker_Open("Open Group", Group.Directory & "\" & Group.Filename, Group.ConnectionString)
+        NotAGroup.DoWork()
+        Assert.True(NotAGroup.TaskFailed)
+        Assert.StartsWith("Cannot Open Group ", NotAGroup.ErrorMessage)
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowReopensItsGroupAndWritesTheIniOnClose()
+        Dim Group As New GroupDatabase()
+        Dim AppFolder As String = IO.Path.Combine(Group.Directory, "app")
+        IO.Directory.CreateDirectory(IO.Path.Combine(AppFolder, "bin"))
+        Dim Ini As New IniManager(IO.Path.Combine(AppFolder, "2060.ini"))
+        Ini.SetValue("Startup", "GroupDirectory", Group.Directory)
+        Ini.SetValue("Startup", "GroupFilename", Group.Filename)
+        Ini.SetValue("Startup", "ConnectionType", "RS232")
+        Ini.SetValue("Startup", "COMPort", 3)
+        Ini.SetValue("Startup", "PaperMarginLeft", 50)
+        Ini.Save()
+
+        Dim WorkingDirectory As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.Combine(AppFolder, "bin")
+        Try
+            Dim Window As New frmMain()
+            Window.Show()
+            Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
+            Window.Close()
+        Finally
+            Environment.CurrentDirectory = WorkingDirectory
+        End Try
+
+        Dim Written As New IniManager(IO.Path.Combine(AppFolder, "2060.ini"))
+        Dim Filename As String = ""
+        Dim Port, Margin, Width As Integer
+        Assert.True(Written.GetValue("Startup", "GroupFilename", Filename))
+        Assert.True(Written.GetValue("Startup", "COMPort", Port))
+        Assert.True(Written.GetValue("Startup", "PaperMarginLeft", Margin))
+        Assert.True(Written.GetValue("dgClients", "Name", Width))
+        Assert.Equal(Group.Filename, Filename)
+        Assert.Equal(3, Port)
+        Assert.Equal(50, Margin)
+    End Sub
+
+End Class

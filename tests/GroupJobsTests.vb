@@ -1,5 +1,6 @@
 Imports Main
 Imports Tools
+Imports System.Windows.Forms
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -52,7 +53,12 @@ Public Class GroupJobsTests
         Try
             Dim Window As New frmMain()
             Window.Show()
+            For Pass As Integer = 1 To 20
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
             Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
+            Assert.Equal("Clients: 0", Window.Controls("lblClientCountInfo").Text)
             Window.Close()
         Finally
             Environment.CurrentDirectory = WorkingDirectory

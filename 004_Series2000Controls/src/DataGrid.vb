@@ -1,6 +1,7 @@
 ''' <summary>
 ''' A grid of whole rows: a click on a cell selects its row (Ctrl adds or removes it, Shift takes
-''' the range from the current row), cells are not edited in place, and Enter reaches KeyDown.
+''' the range from the current row), cells are not edited in place, Enter reaches KeyDown and
+''' Paint is raised.
 ''' </summary>
 Public Class DataGrid
     Inherits System.Windows.Forms.DataGrid
@@ -13,6 +14,16 @@ Public Class DataGrid
             Return CType(Me.BindingContext(Me.DataSource, Me.DataMember), CurrencyManager)
         End Get
     End Property
+
+    ''' <summary>
+    ''' Raised after every paint of the grid (Mono's grid does not raise Control.Paint).
+    ''' </summary>
+    Public Shadows Event Paint As PaintEventHandler
+
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        RaiseEvent Paint(Me, e)
+    End Sub
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim Hit As HitTestInfo = Me.HitTest(e.X, e.Y)

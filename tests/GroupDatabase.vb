@@ -1,4 +1,6 @@
 Imports Mono.Data.Sqlite
+Imports Main
+Imports Tools
 
 ' A group file made from the template that the build makes, opened as frmMain opens it.
 Public Class GroupDatabase
@@ -23,6 +25,13 @@ Public Class GroupDatabase
         End Get
     End Property
 
+    ' The path frmMain.ConstructGroupPath builds.
+    Public ReadOnly Property GroupPath() As String
+        Get
+            Return Directory & "\" & Filename
+        End Get
+    End Property
+
     Public ReadOnly Property ConnectionString() As String
         Get
             Return ConnectionStringOf(Directory, Filename)
@@ -32,6 +41,41 @@ Public Class GroupDatabase
     ' The string frmMain.ConstructConnectionString builds, backslash and all.
     Public Shared Function ConnectionStringOf(ByVal Directory As String, ByVal Filename As String) As String
         Return String.Format("Provider=Microsoft.Jet.OLEDB.4.0;Data Source={0}\{1};Jet OLEDB:Database Password={2}", Directory, Filename, "<DATABASE_PASSWORD>")
+    End Function
+
+    ' The program's folder, whose bin folder the program starts from.
+    Public ReadOnly Property AppFolder() As String
+        Get
+            Return IO.Path.Combine(Directory, "app")
+        End Get
+    End Property
+
+    ' The ini the main window starts with: this group, RS232 on COM3. Save it after adding to it.
+    Public Function StartupIni() As IniManager
+        IO.Directory.CreateDirectory(IO.Path.Combine(AppFolder, "bin"))
+        Dim Ini As New IniManager(IO.Path.Combine(AppFolder, "2060.ini"))
+        Ini.SetValue("Startup", "GroupDirectory", Directory)
+        Ini.SetValue("Startup", "GroupFilename", Filename)
+        Ini.SetValue("Startup", "ConnectionType", "RS232")
+        Ini.SetValue("Startup", "COMPort", 3)
+        Return Ini
+    End Function
+
+    ' Shows the main window as the program starts it, from the bin folder of AppFolder.
+    Public Function ShowMainWindow() As frmMain
+        Dim WorkingDirectory As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = IO.Path.Combine(AppFolder, "bin")
+        Try
+            Dim Window As New frmMain()
+            Window.Show()
+            For Pass As Integer = 1 To 20
+                System.Windows.Forms.Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            Next
+            Return Window
+        Finally
+            Environment.CurrentDirectory = WorkingDirectory
+        End Try
     End Function
 
     Public Sub Execute(ByVal Sql As String)

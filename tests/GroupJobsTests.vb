@@ -1,6 +1,5 @@
 Imports Main
 Imports Tools
-Imports System.Windows.Forms
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -38,33 +37,16 @@ Public Class GroupJobsTests
     <Fact>
     Public Sub MainWindowReopensItsGroupAndWritesTheIniOnClose()
         Dim Group As New GroupDatabase()
-        Dim AppFolder As String = IO.Path.Combine(Group.Directory, "app")
-        IO.Directory.CreateDirectory(IO.Path.Combine(AppFolder, "bin"))
-        Dim Ini As New IniManager(IO.Path.Combine(AppFolder, "2060.ini"))
-        Ini.SetValue("Startup", "GroupDirectory", Group.Directory)
-        Ini.SetValue("Startup", "GroupFilename", Group.Filename)
-        Ini.SetValue("Startup", "ConnectionType", "RS232")
-        Ini.SetValue("Startup", "COMPort", 3)
+        Dim Ini As IniManager = Group.StartupIni()
         Ini.SetValue("Startup", "PaperMarginLeft", 50)
         Ini.Save()
 
-        Dim WorkingDirectory As String = Environment.CurrentDirectory
-        Environment.CurrentDirectory = IO.Path.Combine(AppFolder, "bin")
-        Try
-            Dim Window As New frmMain()
-            Window.Show()
-            For Pass As Integer = 1 To 20
-                Application.DoEvents()
-                Threading.Thread.Sleep(20)
-            Next
-            Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
-            Assert.Equal("Clients: 0", Window.Controls("lblClientCountInfo").Text)
-            Window.Close()
-        Finally
-            Environment.CurrentDirectory = WorkingDirectory
-        End Try
+        Dim Window As frmMain = Group.ShowMainWindow()
+        Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
+        Assert.Equal("Clients: 0", Window.Controls("lblClientCountInfo").Text)
+        Window.Close()
 
-        Dim Written As New IniManager(IO.Path.Combine(AppFolder, "2060.ini"))
+        Dim Written As New IniManager(IO.Path.Combine(Group.AppFolder, "2060.ini"))
         Dim Filename As String = ""
         Dim Port, Margin, Width As Integer
         Assert.True(Written.GetValue("Startup", "GroupFilename", Filename))

@@ -26,7 +26,7 @@ Public Class ClientWorker_Save
             ' method.
             AllowCancel = False
             Dim result As DAL.DCollectionBase.UpdateEnum = m_d_client_list.SaveChanges
-            ' Only FAILED_TO_UPDATE counts as failure; any other result falls through to 100
+            ' Only UPDATE_FAILED counts as failure; any other result falls through to 100
             ' percent.
             If (result = DAL.DCollectionBase.UpdateEnum.UPDATE_FAILED) Then
                 SetTaskAsFailed(String.Format("Cannot Update Group {0}", Chr(34) & m_group_path & Chr(34)), New String() {"Please make sure that the file is not read-only"})

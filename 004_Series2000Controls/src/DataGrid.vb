@@ -25,6 +25,31 @@ Public Class DataGrid
         RaiseEvent Paint(Me, e)
     End Sub
 
+    ''' <summary>
+    ''' A new list starts with no row selected (Mono's grid keeps the old list's row numbers).
+    ''' </summary>
+    Public Shadows Property DataSource() As Object
+        Get
+            Return MyBase.DataSource
+        End Get
+        Set(ByVal Value As Object)
+            Me.ResetSelection()
+            MyBase.DataSource = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' False for a row the grid does not show yet, such as one a worker has just added to the
+    ''' bound list.
+    ''' </summary>
+    Public Shadows Function IsSelected(ByVal row As Integer) As Boolean
+        Try
+            Return MyBase.IsSelected(row)
+        Catch ex As IndexOutOfRangeException
+            Return False
+        End Try
+    End Function
+
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim Hit As HitTestInfo = Me.HitTest(e.X, e.Y)
         If Hit.Type <> HitTestType.Cell Then

@@ -99,6 +99,14 @@ Public Class DataGridColumn_TextBox
     Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal [readOnly] As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
     End Sub
 
+    ''' <summary>
+    ''' Draws the text of GetColumnValueAtRow as it is, so a subclass can show a value in its own
+    ''' words.
+    ''' </summary>
+    Protected Overrides Sub Paint(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal backBrush As Brush, ByVal foreBrush As Brush, ByVal alignToRight As Boolean)
+        Me.PaintText(g, bounds, Convert.ToString(Me.GetColumnValueAtRow(source, rowNum)), backBrush, foreBrush, alignToRight)
+    End Sub
+
 End Class
 
 ''' <summary>

@@ -11,6 +11,7 @@
 '   secure-keys.bin   SIL / SEL   SECURE_ID_NUMBER * SECURE_ID_ENTRY_SIZE bytes    blank: all FF
 '   clock.txt         ST          the time set, then the host's UTC time when it was set
 ' The call log is a text file (format in Program.vb), reread at every SES and SED.
+' In modem mode, once connected, the device commands are ignored until the right PIN was sent.
 Imports System.IO
 Imports System.Linq
 Imports System.Threading

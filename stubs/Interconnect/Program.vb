@@ -24,6 +24,8 @@
 '   Local,2024-05-02 09:05:59,07,40,1,PhoneDTMF,5551234
 ' A line that does not parse is left out (and logged). SBILLINGERASE empties the file.
 Imports System.Threading
+Imports Mono.Unix
+Imports Mono.Unix.Native
 
 Module Program
 
@@ -64,12 +66,18 @@ Module Program
         Console.WriteLine(String.Format("Interconnect on {0}, {1}, memory {2}, calls {3}, clock {4:yyyy-MM-dd HH:mm}; stdin: drop, quit",
                                         Link, If(Modem, "modem, PIN " & Pin, "RS232"), Memory, If(Calls, "none"), TheDevice.Clock))
 
-        AddHandler Console.CancelKeyPress, Sub(Sender, e)
-                                               e.Cancel = True
-                                               TheDevice.Stop()
-                                           End Sub
+        ' Ctrl+C (or kill) stops the device, which removes the link. Not Console.CancelKeyPress:
+        ' Mono's console driver would take over the terminal.
+        Dim Signals() As UnixSignal = {New UnixSignal(Signum.SIGINT), New UnixSignal(Signum.SIGTERM)}
+        Dim Watcher As New Thread(Sub()
+                                      UnixSignal.WaitAny(Signals)
+                                      TheDevice.Stop()
+                                  End Sub)
+        Watcher.IsBackground = True
+        Watcher.Start()
         Dim Input As New Thread(Sub()
-                                    Dim Line As String = Console.ReadLine()
+                                    Dim Reader As New IO.StreamReader(Console.OpenStandardInput())
+                                    Dim Line As String = Reader.ReadLine()
                                     Do Until Line Is Nothing
                                         Select Case Line.Trim()
                                             Case "drop" : TheDevice.DropCarrier()
@@ -77,7 +85,7 @@ Module Program
                                             Case ""
                                             Case Else : Console.WriteLine("stdin: drop, quit")
                                         End Select
-                                        Line = Console.ReadLine()
+                                        Line = Reader.ReadLine()
                                     Loop
                                 End Sub)
         Input.IsBackground = True

@@ -55,17 +55,18 @@ Public Class frmProgress
 
 #Region " Worker Event Handlers "
 
+    ' The worker raises its events on its own thread; the controls change on the dialog's.
     Private Sub m_worker_TaskChanged(ByVal Task As String) Handles m_worker.TaskChanged
-        CurrentTask = Task
+        Me.Invoke(Sub() CurrentTask = Task)
     End Sub
     Private Sub m_worker_PercentChanged(ByVal Value As Integer) Handles m_worker.PercentChanged
-        PercentComplete = Value
+        Me.Invoke(Sub() PercentComplete = Value)
     End Sub
     Private Sub m_worker_ResultChanged(ByVal Result As String) Handles m_worker.ResultChanged
-        CurrentResult = Result
+        Me.Invoke(Sub() CurrentResult = Result)
     End Sub
     Private Sub m_worker_AllowCancelChanged(ByVal Value As Boolean) Handles m_worker.AllowCancelChanged
-        btnCancel.Visible = Value
+        Me.Invoke(Sub() btnCancel.Visible = Value)
     End Sub
     ''' <summary>
     ''' MsgResult passes the user's Abort, Retry or Ignore choice back to the worker.
@@ -104,9 +105,13 @@ Public Class frmProgress
     ''' </summary>
     Private Sub ActivateTask()
         m_worker.DoWork()
-        PercentComplete = 100
-        Me.DialogResult = DialogResult.OK
-        Me.Close()
+        Me.Invoke(Sub()
+                      ' The worker may outlive the dialog (its transport still raises events).
+                      m_worker = Nothing
+                      PercentComplete = 100
+                      Me.DialogResult = DialogResult.OK
+                      Me.Close()
+                  End Sub)
     End Sub
     Private Sub frmProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim TaskThread As New Threading.Thread(AddressOf ActivateTask)

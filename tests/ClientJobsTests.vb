@@ -24,7 +24,7 @@ Public Class ClientJobsTests
     End Sub
 
     ' Add Client as frmMain runs it, with the name typed into frmClient.
-    Private Shared Function AddClient(ByVal Target As GroupDatabase, ByVal Name As String) As Integer
+    Friend Shared Function AddClient(ByVal Target As GroupDatabase, ByVal Name As String) As Integer
         Dim NewClientCollection As New DClientCollection(Target.ConnectionString)
         Clients(Target).Copy(NewClientCollection)
         WhenShown("frmClient", Sub(Dialog)

@@ -77,6 +77,8 @@ Friend Class UiThreadContext : Inherits SynchronizationContext : Implements IDis
     Private ReadOnly m_control As New Windows.Forms.Control()
 
     Public Sub New()
+        ' Nor may WinForms put its own in place of this one when a form is shown.
+        Windows.Forms.WindowsFormsSynchronizationContext.AutoInstall = False
         m_control.CreateControl()
         SetSynchronizationContext(Me)
     End Sub

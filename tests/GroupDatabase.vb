@@ -87,6 +87,21 @@ Public Class GroupDatabase
         End Using
     End Sub
 
+    ' The rows of Table without their IDs, sorted, as one line of text.
+    Public Function Rows(ByVal Table As String) As String
+        Dim Lines As New List(Of String)
+        Using Connection As New SqliteConnection("Data Source=" & FilePath)
+            Connection.Open()
+            Using Command As New SqliteCommand("SELECT * FROM " & Table, Connection), Reader As SqliteDataReader = Command.ExecuteReader()
+                Do While Reader.Read()
+                    Lines.Add(String.Join("|", Enumerable.Range(0, Reader.FieldCount).Where(Function(i) Reader.GetName(i) <> "ID").Select(Function(i) Convert.ToString(Reader(i)))))
+                Loop
+            End Using
+        End Using
+        Lines.Sort()
+        Return String.Join("; ", Lines)
+    End Function
+
     Public Function Scalar(ByVal Sql As String) As Object
         Using Connection As New SqliteConnection("Data Source=" & FilePath)
             Connection.Open()

@@ -56,20 +56,21 @@ Public Class frmConnect
 
 #Region " Worker Event Handlers "
 
+    ' The worker raises its events on its own thread; the controls change on the dialog's.
     Private Sub m_worker_TaskChanged(ByVal Task As String) Handles m_worker.TaskChanged
-        CurrentTask = Task
+        Me.Invoke(Sub() CurrentTask = Task)
     End Sub
     Private Sub m_worker_PercentChanged(ByVal Value As Integer) Handles m_worker.PercentChanged
-        PercentComplete = Value
+        Me.Invoke(Sub() PercentComplete = Value)
     End Sub
     Private Sub m_worker_ResultChanged(ByVal Result As String) Handles m_worker.ResultChanged
-        CurrentResult = Result
+        Me.Invoke(Sub() CurrentResult = Result)
     End Sub
     Private Sub m_worker_AllowKickModemChanged(ByVal Value As Boolean) Handles m_worker.AllowKickModemChanged
-        btnKickModem.Visible = Value
+        Me.Invoke(Sub() btnKickModem.Visible = Value)
     End Sub
     Private Sub m_worker_AllowCancelChanged(ByVal Value As Boolean) Handles m_worker.AllowCancelChanged
-        btnCancel.Visible = Value
+        Me.Invoke(Sub() btnCancel.Visible = Value)
     End Sub
     ''' <summary>
     ''' MsgResult passes the user's Abort, Retry or Ignore choice back to the worker.
@@ -114,9 +115,12 @@ Public Class frmConnect
     ''' </summary>
     Public Sub ActivateTask()
         m_worker.DoWork()
-        PercentComplete = 100
-        Me.Close()
-        Me.Invalidate()
+        Me.Invoke(Sub()
+                      ' The worker's transport outlives this dialog and still raises its events.
+                      m_worker = Nothing
+                      PercentComplete = 100
+                      Me.Close()
+                  End Sub)
     End Sub
     Private Sub frmProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The work runs off the form's thread so the dialog can show while it proceeds.

@@ -22,8 +22,10 @@ Namespace SerialIO
         Private Declare Function cfsetspeed Lib "libc" (ByVal Termios() As Byte, ByVal Speed As Integer) As Integer
 
         ''' <summary>
-        ''' Raised when bytes arrive while the port is open: on the thread that created the port if
-        ''' that thread has a SynchronizationContext (the UI thread), else on the reader thread.
+        ''' Raised when bytes arrive while the port is open: on the thread that last wrote to the
+        ''' port while it lives (a worker, whose waits pump messages and read what OnComm
+        ''' gathers), else on the thread that created the port if that thread has a
+        ''' SynchronizationContext (the UI thread), else on the reader thread.
         ''' </summary>
         Public Event OnComm()
 
@@ -38,6 +40,8 @@ Namespace SerialIO
         Private m_fd As Integer = -1
         Private m_reader As Thread
         Private m_reading As Boolean
+        Private m_writer As Thread
+        Private m_writer_control As Windows.Forms.Control
 
         Public Property PortOpen As Boolean
             Get
@@ -94,7 +98,10 @@ Namespace SerialIO
                     m_input.AddRange(Data.Take(Count))
                 End SyncLock
                 If EnableOnComm Then
-                    If m_context Is Nothing Then
+                    Dim Writer As Thread = m_writer, WriterControl As Windows.Forms.Control = m_writer_control
+                    If Writer IsNot Nothing AndAlso Writer.IsAlive AndAlso WriterControl.IsHandleCreated Then
+                        WriterControl.BeginInvoke(New Windows.Forms.MethodInvoker(Sub() RaiseEvent OnComm()))
+                    ElseIf m_context Is Nothing Then
                         RaiseEvent OnComm()
                     Else
                         m_context.Post(Sub(State) RaiseEvent OnComm(), Nothing)
@@ -107,6 +114,12 @@ Namespace SerialIO
         ''' Writes the bytes in order.
         ''' </summary>
         Public Sub Output(ByVal Data() As Byte)
+            If m_writer IsNot Thread.CurrentThread Then
+                Dim WriterControl As New Windows.Forms.Control()
+                WriterControl.CreateControl()
+                m_writer_control = WriterControl
+                m_writer = Thread.CurrentThread
+            End If
             If write(m_fd, Data, New IntPtr(Data.Length)).ToInt32() <> Data.Length Then
                 Throw New System.IO.IOException("COM" & CommPort & ": write failed")
             End If

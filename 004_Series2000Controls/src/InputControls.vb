@@ -50,6 +50,19 @@ Public Class NumericUpDown
         End Set
     End Property
 
+    ''' <summary>
+    ''' A value set outside Minimum to Maximum is brought to the nearer limit (frmChannel sets Tx
+    ''' from Rx as it is typed).
+    ''' </summary>
+    Public Shadows Property Value() As Decimal
+        Get
+            Return MyBase.Value
+        End Get
+        Set(ByVal Value As Decimal)
+            MyBase.Value = Math.Min(Math.Max(Value, Me.Minimum), Me.Maximum)
+        End Set
+    End Property
+
     Protected Overrides Sub UpdateEditText()
         MyBase.UpdateEditText()
         Dim NewText As String = Me.Text

@@ -21,6 +21,16 @@ Public Class PackJobsTests
         Window.Close()
     End Sub
 
+    ' Brings a tab to the front as a click on it does; its buttons are set as it paints.
+    Private Shared Sub ShowTab(ByVal Config As Form, ByVal TabName As String)
+        Dim Page As TabPage = CType(Child(Config, TabName), TabPage)
+        CType(Page.Parent, TabControl).SelectedTab = Page
+        For Pass As Integer = 1 To 10
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Next
+    End Sub
+
     <Fact>
     Public Sub AddChannelTakesTheLowestFreeNumberAndTxFollowsRx()
         EditPack(Sub(Config)
@@ -31,6 +41,69 @@ Public Class PackJobsTests
                      Click(Config, "btnAddChannel")
                  End Sub)
         Assert.Equal("1|8000000|8000000; 2|12000000|12000000", String.Join("; ", Group.Rows("Channel").Split({"; "}, StringSplitOptions.None).Select(Function(Row) String.Join("|", Row.Split("|"c).Skip(1).Take(3)))))
+    End Sub
+
+    <Fact>
+    Public Sub AddTollFreePrefix()
+        EditPack(Sub(Config)
+                     WhenShown("frmPrefix", Sub(Dialog)
+                                                Child(Dialog, "txtPrefix").Text = "1800"
+                                                Click(Dialog, "btnOK")
+                                            End Sub)
+                     ShowTab(Config, "tabPrefixes")
+                     Click(Config, "btnAddTollFreePrefix")
+                 End Sub)
+        Assert.Equal("1|1800", Group.Rows("TollFreePrefixes"))
+    End Sub
+
+    <Fact>
+    Public Sub EditPresetNumber()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabPresetNumbers")
+                     CType(Child(Config, "dgPresetNumbers"), Series_2000_Controls.DataGrid).Select(0)
+                     ShowTab(Config, "tabPresetNumbers")
+                     WhenShown("frmPresetNumber", Sub(Dialog)
+                                                      Child(Dialog, "txtPresetNumber").Text = "0299998888"
+                                                      Click(Dialog, "btnOK")
+                                                  End Sub)
+                     Click(Config, "btnEditPresetNumber")
+                 End Sub)
+        Assert.Equal("0299998888", Group.Scalar("SELECT PhoneNumber FROM PresetNumber WHERE Entry = 1"))
+    End Sub
+
+    ' A range inserted inside the barred 4-digit range is kept; the barred pieces either side of
+    ' it are dropped as the default, and the 6-digit range stays.
+    <Fact>
+    Public Sub InsertPhoneAccessRangeIsMergedIntoTheList()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabPhoneAccess")
+                     CType(Child(Config, "dgPhoneAccess"), Series_2000_Controls.DataGrid).Select(0)
+                     ShowTab(Config, "tabPhoneAccess")
+                     WhenShown("Insert Phone Access Item", Sub(Dialog)
+                                                               CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 1000
+                                                               CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 1999
+                                                               CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 4
+                                                               Click(Dialog, "btnOK")
+                                                           End Sub)
+                     Click(Config, "btnInsertPhoneAccess")
+                 End Sub)
+        Assert.Equal("1|4|1000|1999|4; 1|6|0|999999|0", Group.Rows("PhoneAccess"))
+    End Sub
+
+    <Fact>
+    Public Sub EditALEPhoneAccess()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabALEPhoneAccess")
+                     CType(Child(Config, "dgALEPhoneAccess"), Series_2000_Controls.DataGrid).Select(1)
+                     ShowTab(Config, "tabALEPhoneAccess")
+                     WhenShown("frmALEAccess", Sub(Dialog)
+                                                   CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 4
+                                                   Click(Dialog, "btnOK")
+                                               End Sub)
+                     Click(Config, "btnEditALEPhoneAccess")
+                 End Sub)
+        Assert.Equal(4L, Convert.ToInt64(Group.Scalar("SELECT AccessLevel FROM ALEPhoneAccess WHERE Slot = 1")))
+        Assert.Equal(1L, Group.Scalar("SELECT COUNT(*) FROM ALEPhoneAccess WHERE AccessLevel <> 0"))
     End Sub
 
 End Class

@@ -106,4 +106,35 @@ Public Class PackJobsTests
         Assert.Equal(1L, Group.Scalar("SELECT COUNT(*) FROM ALEPhoneAccess WHERE AccessLevel <> 0"))
     End Sub
 
+    <Fact>
+    Public Sub ScanTableTakesTheSelectedChannelAndScanOnStartup()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabScanTable")
+                     CType(Child(Config, "lstChannelsAvailable"), System.Windows.Forms.ListBox).SelectedIndex = 0
+                     Click(Config, "btnAddToScanTable")
+                     CType(Child(Config, "chkScanOnStartup"), CheckBox).Checked = True
+                 End Sub)
+        Assert.Equal("1|1", Group.Rows("ScanTableElement"))
+        Assert.Equal(-1L, Convert.ToInt64(Group.Scalar("SELECT StartupScan FROM SystemSettings")))
+    End Sub
+
+    <Fact>
+    Public Sub StandardSettingWritesTheSettingsRow()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabStandardSettings")
+                     CType(Child(Config, "chkALEEnabled"), CheckBox).Checked = True
+                 End Sub)
+        Assert.Equal(-1L, Convert.ToInt64(Group.Scalar("SELECT ALEEnabled FROM SystemSettings")))
+    End Sub
+
+    ' Italy, the fifth of ClientData's country tones.
+    <Fact>
+    Public Sub CountryCadenceSetsTheSixTimes()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabCadenceSettings")
+                     CType(Child(Config, "cboCountryCadence"), ComboBox).SelectedIndex = 5
+                 End Sub)
+        Assert.Equal("4|500|500|1000|4000|1000|4000", Group.Scalar("SELECT Country || '|' || BusyOnTime || '|' || BusyOffTime || '|' || RingOnTime1 || '|' || RingOffTime1 || '|' || RingOnTime2 || '|' || RingOffTime2 FROM SystemSettings"))
+    End Sub
+
 End Class

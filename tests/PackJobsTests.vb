@@ -137,4 +137,22 @@ Public Class PackJobsTests
         Assert.Equal("4|500|500|1000|4000|1000|4000", Group.Scalar("SELECT Country || '|' || BusyOnTime || '|' || BusyOffTime || '|' || RingOnTime1 || '|' || RingOffTime1 || '|' || RingOnTime2 || '|' || RingOffTime2 FROM SystemSettings"))
     End Sub
 
+    <Fact>
+    Public Sub InsertSecureKeyRange()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabSecureKeys")
+                     CType(Child(Config, "dgSecureKeys"), Series_2000_Controls.DataGrid).Select(0)
+                     ShowTab(Config, "tabSecureKeys")
+                     WhenShown("Insert Secure Key Item", Sub(Dialog)
+                                                             CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 100
+                                                             CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 200
+                                                             CType(Child(Dialog, "chkSecureCallIDEnabled"), CheckBox).Checked = True
+                                                             CType(Child(Dialog, "numKey"), NumericUpDown).Value = 77
+                                                             Click(Dialog, "btnOK")
+                                                         End Sub)
+                     Click(Config, "btnInsertSecureKey")
+                 End Sub)
+        Assert.Contains("1|4|100|200|77", Group.Rows("SecureKey"))
+    End Sub
+
 End Class

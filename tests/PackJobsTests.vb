@@ -155,4 +155,36 @@ Public Class PackJobsTests
         Assert.Contains("1|4|100|200|77", Group.Rows("SecureKey"))
     End Sub
 
+    <Fact>
+    Public Sub InsertTxcvrAccessRange()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabTxcvrAccess")
+                     CType(Child(Config, "dgTxcvrAccess"), Series_2000_Controls.DataGrid).Select(1)
+                     ShowTab(Config, "tabTxcvrAccess")
+                     WhenShown("Insert Txcvr Access Item", Sub(Dialog)
+                                                               CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 200000
+                                                               CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 299999
+                                                               CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 2
+                                                               Click(Dialog, "btnOK")
+                                                           End Sub)
+                     Click(Config, "btnInsertTxcvrAccess")
+                 End Sub)
+        Assert.Equal("1|4|0|9999|0; 1|6|200000|299999|2", Group.Rows("TxcvrAccess"))
+    End Sub
+
+    <Fact>
+    Public Sub EditALETxcvrAccess()
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabALETxcvrAccess")
+                     CType(Child(Config, "dgALETxcvrAccess"), Series_2000_Controls.DataGrid).Select(2)
+                     ShowTab(Config, "tabALETxcvrAccess")
+                     WhenShown("ALE Txcvr Access Configuration", Sub(Dialog)
+                                                                     CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 1
+                                                                     Click(Dialog, "btnOK")
+                                                                 End Sub)
+                     Click(Config, "btnEditALETxcvrAccess")
+                 End Sub)
+        Assert.Equal(1L, Convert.ToInt64(Group.Scalar("SELECT AccessLevel FROM ALETxcvrAccess WHERE Slot = 2")))
+    End Sub
+
 End Class

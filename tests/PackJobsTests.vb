@@ -31,6 +31,13 @@ Public Class PackJobsTests
         Next
     End Sub
 
+    ' Selects a row of a tab's grid, the tab shown before and after, as a click on the row does.
+    Private Shared Sub SelectRow(ByVal Config As Form, ByVal TabName As String, ByVal GridName As String, ByVal Row As Integer)
+        ShowTab(Config, TabName)
+        CType(Child(Config, GridName), Series_2000_Controls.DataGrid).Select(Row)
+        ShowTab(Config, TabName)
+    End Sub
+
     <Fact>
     Public Sub AddChannelTakesTheLowestFreeNumberAndTxFollowsRx()
         EditPack(Sub(Config)
@@ -59,9 +66,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub EditPresetNumber()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabPresetNumbers")
-                     CType(Child(Config, "dgPresetNumbers"), Series_2000_Controls.DataGrid).Select(0)
-                     ShowTab(Config, "tabPresetNumbers")
+                     SelectRow(Config, "tabPresetNumbers", "dgPresetNumbers", 0)
                      WhenShown("frmPresetNumber", Sub(Dialog)
                                                       Child(Dialog, "txtPresetNumber").Text = "0299998888"
                                                       Click(Dialog, "btnOK")
@@ -76,9 +81,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub InsertPhoneAccessRangeIsMergedIntoTheList()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabPhoneAccess")
-                     CType(Child(Config, "dgPhoneAccess"), Series_2000_Controls.DataGrid).Select(0)
-                     ShowTab(Config, "tabPhoneAccess")
+                     SelectRow(Config, "tabPhoneAccess", "dgPhoneAccess", 0)
                      WhenShown("Insert Phone Access Item", Sub(Dialog)
                                                                CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 1000
                                                                CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 1999
@@ -93,9 +96,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub EditALEPhoneAccess()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabALEPhoneAccess")
-                     CType(Child(Config, "dgALEPhoneAccess"), Series_2000_Controls.DataGrid).Select(1)
-                     ShowTab(Config, "tabALEPhoneAccess")
+                     SelectRow(Config, "tabALEPhoneAccess", "dgALEPhoneAccess", 1)
                      WhenShown("frmALEAccess", Sub(Dialog)
                                                    CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 4
                                                    Click(Dialog, "btnOK")
@@ -140,9 +141,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub InsertSecureKeyRange()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabSecureKeys")
-                     CType(Child(Config, "dgSecureKeys"), Series_2000_Controls.DataGrid).Select(0)
-                     ShowTab(Config, "tabSecureKeys")
+                     SelectRow(Config, "tabSecureKeys", "dgSecureKeys", 0)
                      WhenShown("Insert Secure Key Item", Sub(Dialog)
                                                              CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 100
                                                              CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 200
@@ -158,9 +157,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub InsertTxcvrAccessRange()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabTxcvrAccess")
-                     CType(Child(Config, "dgTxcvrAccess"), Series_2000_Controls.DataGrid).Select(1)
-                     ShowTab(Config, "tabTxcvrAccess")
+                     SelectRow(Config, "tabTxcvrAccess", "dgTxcvrAccess", 1)
                      WhenShown("Insert Txcvr Access Item", Sub(Dialog)
                                                                CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 200000
                                                                CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 299999
@@ -175,9 +172,7 @@ Public Class PackJobsTests
     <Fact>
     Public Sub EditALETxcvrAccess()
         EditPack(Sub(Config)
-                     ShowTab(Config, "tabALETxcvrAccess")
-                     CType(Child(Config, "dgALETxcvrAccess"), Series_2000_Controls.DataGrid).Select(2)
-                     ShowTab(Config, "tabALETxcvrAccess")
+                     SelectRow(Config, "tabALETxcvrAccess", "dgALETxcvrAccess", 2)
                      WhenShown("ALE Txcvr Access Configuration", Sub(Dialog)
                                                                      CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 1
                                                                      Click(Dialog, "btnOK")

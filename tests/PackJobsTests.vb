@@ -6,9 +6,11 @@ Public Class PackJobsTests
 
     Private ReadOnly Group As New GroupDatabase()
 
-    ' Opens Edit Pack on a client made by Add Client, runs Edit on the pack dialog, then presses OK.
-    Private Sub EditPack(ByVal Edit As Action(Of Form))
+    ' Opens Edit Pack on a client made by Add Client (then changed by the Stored SQL), runs Edit
+    ' on the pack dialog, then presses OK.
+    Private Sub EditPack(ByVal Edit As Action(Of Form), Optional ByVal Stored As String = Nothing)
         ClientJobsTests.AddClient(Group, "North")
+        If Stored IsNot Nothing Then Group.Execute(Stored)
         Group.StartupIni().Save()
         Dim Window As frmMain = Group.ShowMainWindow()
         CType(Window.Controls("dgClients"), Series_2000_Controls.DataGrid).Select(0)
@@ -48,6 +50,56 @@ Public Class PackJobsTests
                      Click(Config, "btnAddChannel")
                  End Sub)
         Assert.Equal("1|8000000|8000000; 2|12000000|12000000", String.Join("; ", Group.Rows("Channel").Split({"; "}, StringSplitOptions.None).Select(Function(Row) String.Join("|", Row.Split("|"c).Skip(1).Take(3)))))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteChannelDropsItsScanTableEntry()
+        EditPack(Sub(Config)
+                     SelectRow(Config, "tabChannels", "dgChannels", 1)
+                     WhenShown("Confirm Channel Delete", Sub(Dialog) Press(Dialog, "OK"))
+                     Click(Config, "btnDeleteChannel")
+                 End Sub, "INSERT INTO Channel (ClientID, ChannelNumber, RXFrequency, TXFrequency, Mode, PowerSelect, Antenna, SelcallType) SELECT ClientID, 2, 9000000, 9000000, Mode, PowerSelect, Antenna, SelcallType FROM Channel; " &
+                          "INSERT INTO ScanTableElement (ClientID, ChannelNumber) SELECT ClientID, 2 FROM Channel")
+        Assert.Equal(1L, Group.Scalar("SELECT COUNT(*) FROM Channel"))
+        Assert.Equal(0L, Group.Scalar("SELECT COUNT(*) FROM ScanTableElement"))
+    End Sub
+
+    ' The text a message box shows.
+    Private Shared Function MessageOf(ByVal Box As Form) As String
+        Dim Texts As New List(Of String)
+        Dim Type As Type = Box.GetType()
+        Do While Type IsNot Nothing
+            Texts.AddRange(Type.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly).Where(Function(Field) Field.FieldType Is GetType(String)).Select(Function(Field) Convert.ToString(Field.GetValue(Box))))
+            Type = Type.BaseType
+        Loop
+        Return String.Join(vbLf, Texts)
+    End Function
+
+    ' A stored channel with its Rx frequency out of range is listed on OK: No keeps the dialog
+    ' open with nothing saved, Yes saves.
+    <Fact>
+    Public Sub OKListsTheErrorsAndSavesOnlyOnYes()
+        Dim Messages As New List(Of String)
+        Dim Answer = Function(Button As String) Sub(Box As Form)
+                                                       Messages.Add(MessageOf(Box))
+                                                       Press(Box, Button)
+                                                   End Sub
+        EditPack(Sub(Config)
+                     WhenShown("frmPrefix", Sub(Dialog)
+                                                Child(Dialog, "txtPrefix").Text = "1800"
+                                                Click(Dialog, "btnOK")
+                                            End Sub)
+                     ShowTab(Config, "tabPrefixes")
+                     Click(Config, "btnAddTollFreePrefix")
+                     WhenShown("WARNING - Configuration Error", Answer("No"))
+                     Click(Config, "btnOK")
+                     Assert.True(Config.Visible)
+                     Assert.Equal("", Group.Rows("TollFreePrefixes"))
+                     WhenShown("WARNING - Configuration Error", Answer("Yes"))
+                 End Sub, "UPDATE Channel SET RXFrequency = 100000")
+        Assert.Equal(2, Messages.Count)
+        Assert.Contains("Channels Tab - Invalid Rx Frequency... Channel ""1"" must have its Rx Frequency between 500 and 30000", Messages(0))
+        Assert.Equal("1|1800", Group.Rows("TollFreePrefixes"))
     End Sub
 
     <Fact>
@@ -152,6 +204,37 @@ Public Class PackJobsTests
                      Click(Config, "btnInsertSecureKey")
                  End Sub)
         Assert.Contains("1|4|100|200|77", Group.Rows("SecureKey"))
+    End Sub
+
+    ' Both selected rows take the level chosen.
+    <Fact>
+    Public Sub MultiEditPhoneAccessSetsTheLevelOfEachRow()
+        EditPack(Sub(Config)
+                     SelectRow(Config, "tabPhoneAccess", "dgPhoneAccess", 0)
+                     CType(Child(Config, "dgPhoneAccess"), Series_2000_Controls.DataGrid).Select(1)
+                     WhenShown("Phone Access Configuration", Sub(Dialog)
+                                                                 CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 3
+                                                                 Click(Dialog, "btnOK")
+                                                             End Sub)
+                     Click(Config, "btnEditPhoneAccess")
+                 End Sub)
+        Assert.Equal("1|4|0|9999|3; 1|6|0|999999|3", Group.Rows("PhoneAccess"))
+    End Sub
+
+    ' Multi-edit changes the key only.
+    <Fact>
+    Public Sub MultiEditSecureKeysSetsTheKeyOfEachRow()
+        EditPack(Sub(Config)
+                     SelectRow(Config, "tabSecureKeys", "dgSecureKeys", 0)
+                     CType(Child(Config, "dgSecureKeys"), Series_2000_Controls.DataGrid).Select(1)
+                     WhenShown("Secure Keys Configuration", Sub(Dialog)
+                                                                CType(Child(Dialog, "chkSecureCallIDEnabled"), CheckBox).Checked = True
+                                                                CType(Child(Dialog, "numKey"), NumericUpDown).Value = 55
+                                                                Click(Dialog, "btnOK")
+                                                            End Sub)
+                     Click(Config, "btnEditSecureKey")
+                 End Sub)
+        Assert.Equal("1|4|0|9999|55; 1|6|0|999999|55", Group.Rows("SecureKey"))
     End Sub
 
     <Fact>

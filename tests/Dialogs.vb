@@ -3,13 +3,13 @@ Imports System.Windows.Forms
 ' Answers the dialogs a job opens, as a user would, from a timer on the test's own thread.
 Public Module Dialogs
 
-    ' Runs Answer on the form named or titled FormName once it is open, on the form's own thread
+    ' Runs Answer on the form named, titled or typed FormName once it is open, on the form's own thread
     ' (a worker's thread shows its message boxes).
     Public Sub WhenShown(ByVal FormName As String, ByVal Answer As Action(Of Form))
         Dim Poll As New Timer() With {.Interval = 100}
         AddHandler Poll.Tick, Sub()
                                   For Each Open As Form In Application.OpenForms.Cast(Of Form)().ToArray()
-                                      If (Open.Name = FormName OrElse Open.Text = FormName) AndAlso Open.Visible Then
+                                      If (Open.Name = FormName OrElse Open.Text = FormName OrElse Open.GetType().Name = FormName) AndAlso Open.Visible Then
                                           Poll.Stop()
                                           If Open.InvokeRequired Then Open.BeginInvoke(Answer, Open) Else Answer(Open)
                                           Return

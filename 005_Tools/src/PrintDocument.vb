@@ -1,8 +1,8 @@
 Imports System.Drawing.Printing
 
 ''' <summary>
-''' Derived classes set m_font, m_fmt, m_printLoc and m_printSize before printing, and can handle
-''' PrintTitle.
+''' The font and format are set as printing begins and the print location and size from each
+''' page's margins; derived classes queue their lines with AddLine and can handle PrintTitle.
 ''' </summary>
 Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintDocument
     Protected Const LINE_SEPARATOR As String = "-"
@@ -32,15 +32,22 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
         m_line_list.Add(Line)
     End Sub
 
-    Private Sub PrintManager_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs)
+    Private Sub PrintManager_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles Me.BeginPrint
         ' BeginPrint replaces the list, so lines have to be queued with AddLine after it runs.
         m_line = 0
         m_line_list = New ArrayList
+        m_font = New Font(FontFamily.GenericMonospace, 10)
+        m_fmt = New System.Drawing.StringFormat
     End Sub
 
-    Private Sub PrintManager_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintManager_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Me.PrintPage
         Dim RowPrintedCount, LineMinSize, LineSize As Single, LinePrinted As Integer, LineCompleted As Integer, i_Line As Integer
         i_Line = m_line
+        ' Mono places printed text in points whatever the page unit, so the page is laid out in
+        ' points; the margins are in hundredths of an inch.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        m_printLoc = New PointF(e.MarginBounds.X * 0.72F, e.MarginBounds.Y * 0.72F)
+        m_printSize = New SizeF(e.MarginBounds.Width * 0.72F, e.MarginBounds.Height * 0.72F)
         m_pos.X = m_printLoc.X
         m_pos.Y = m_printLoc.Y
         m_size.Width = m_printSize.Width

@@ -128,20 +128,26 @@ Public Class PackJobsTests
         Assert.Equal("0299998888", Group.Scalar("SELECT PhoneNumber FROM PresetNumber WHERE Entry = 1"))
     End Sub
 
+    ' Inserts StartID-EndID at the access level Level on the Phone or Txcvr Access tab, through
+    ' its insert dialog, with the grid's row Row selected.
+    Private Sub InsertAccessRange(ByVal Access As String, ByVal Row As Integer, ByVal StartID As Integer, ByVal EndID As Integer, ByVal Level As Integer)
+        EditPack(Sub(Config)
+                     SelectRow(Config, "tab" & Access & "Access", "dg" & Access & "Access", Row)
+                     WhenShown("Insert " & Access & " Access Item", Sub(Dialog)
+                                                                        CType(Child(Dialog, "numStartID"), NumericUpDown).Value = StartID
+                                                                        CType(Child(Dialog, "numEndID"), NumericUpDown).Value = EndID
+                                                                        CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = Level
+                                                                        Click(Dialog, "btnOK")
+                                                                    End Sub)
+                     Click(Config, "btnInsert" & Access & "Access")
+                 End Sub)
+    End Sub
+
     ' A range inserted inside the barred 4-digit range is kept; the barred pieces either side of
     ' it are dropped as the default, and the 6-digit range stays.
     <Fact>
     Public Sub InsertPhoneAccessRangeIsMergedIntoTheList()
-        EditPack(Sub(Config)
-                     SelectRow(Config, "tabPhoneAccess", "dgPhoneAccess", 0)
-                     WhenShown("Insert Phone Access Item", Sub(Dialog)
-                                                               CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 1000
-                                                               CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 1999
-                                                               CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 4
-                                                               Click(Dialog, "btnOK")
-                                                           End Sub)
-                     Click(Config, "btnInsertPhoneAccess")
-                 End Sub)
+        InsertAccessRange("Phone", 0, 1000, 1999, 4)
         Assert.Equal("1|4|1000|1999|4; 1|6|0|999999|0", Group.Rows("PhoneAccess"))
     End Sub
 
@@ -239,16 +245,7 @@ Public Class PackJobsTests
 
     <Fact>
     Public Sub InsertTxcvrAccessRange()
-        EditPack(Sub(Config)
-                     SelectRow(Config, "tabTxcvrAccess", "dgTxcvrAccess", 1)
-                     WhenShown("Insert Txcvr Access Item", Sub(Dialog)
-                                                               CType(Child(Dialog, "numStartID"), NumericUpDown).Value = 200000
-                                                               CType(Child(Dialog, "numEndID"), NumericUpDown).Value = 299999
-                                                               CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 2
-                                                               Click(Dialog, "btnOK")
-                                                           End Sub)
-                     Click(Config, "btnInsertTxcvrAccess")
-                 End Sub)
+        InsertAccessRange("Txcvr", 1, 200000, 299999, 2)
         Assert.Equal("1|4|0|9999|0; 1|6|200000|299999|2", Group.Rows("TxcvrAccess"))
     End Sub
 

@@ -37,7 +37,8 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
         m_line = 0
         m_line_list = New ArrayList
         m_font = New Font(FontFamily.GenericMonospace, 10)
-        m_fmt = New System.Drawing.StringFormat
+        ' Mono's print preview draws no text into a rectangle in points unless it is unclipped.
+        m_fmt = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
     End Sub
 
     Private Sub PrintManager_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Me.PrintPage
@@ -54,7 +55,7 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
         m_size.Height = m_printSize.Height
 
         ' This is the page height in font lines, for example 500 / 20 = 25.
-        m_remainingLines = CInt(m_size.Height / m_font.Height)
+        m_remainingLines = CInt(m_size.Height / m_font.GetHeight(e.Graphics))
 
         If m_line = 0 Then
             RaiseEvent PrintTitle(e)

@@ -52,6 +52,27 @@ Public Class PackJobsTests
         Assert.Equal("1|8000000|8000000; 2|12000000|12000000", String.Join("; ", Group.Rows("Channel").Split({"; "}, StringSplitOptions.None).Select(Function(Row) String.Join("|", Row.Split("|"c).Skip(1).Take(3)))))
     End Sub
 
+    ' A number typed as one keystroke over the offered number is the number OK checks.
+    <Fact>
+    Public Sub AddChannelWithATypedNumberThatExistsIsRefused()
+        Dim Message As String = Nothing
+        EditPack(Sub(Config)
+                     WhenShown("frmChannel", Sub(Dialog)
+                                                 Dim Number As Control = Child(Dialog, "numChannelNumber")
+                                                 Number.Controls.OfType(Of System.Windows.Forms.TextBox)().First().Text = "1"
+                                                 WhenShown("Configuration Error", Sub(Box)
+                                                                                      Message = MessageOf(Box)
+                                                                                      Press(Box, "OK")
+                                                                                      Click(Dialog, "btnCancel")
+                                                                                  End Sub)
+                                                 Click(Dialog, "btnOK")
+                                             End Sub)
+                     Click(Config, "btnAddChannel")
+                 End Sub)
+        Assert.Contains("Channel Number already exists", Message)
+        Assert.Equal(1L, Group.Scalar("SELECT COUNT(*) FROM Channel"))
+    End Sub
+
     <Fact>
     Public Sub DeleteChannelDropsItsScanTableEntry()
         EditPack(Sub(Config)

@@ -68,7 +68,9 @@ Public Class NumericUpDown
         Dim NewText As String = Me.Text
         If m_value_length > 0 Then NewText = Decimal.Truncate(Me.Value).ToString(New String("0"c, m_value_length))
         RaiseEvent UpdatingText(NewText)
-        Me.ChangingText = True
+        ' Mono takes the next change of the text as the control's own while ChangingText is set, so
+        ' it is set only when the text changes (also after the base class set the same text).
+        Me.ChangingText = (NewText <> Me.Text)
         Me.Text = NewText
     End Sub
 

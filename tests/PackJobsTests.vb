@@ -85,6 +85,29 @@ Public Class PackJobsTests
         Assert.Equal(0L, Group.Scalar("SELECT COUNT(*) FROM ScanTableElement"))
     End Sub
 
+    ' Two channels with different antennas: a press on the greyed antenna field, raised as Mono
+    ' raises it (in the field's own coordinates, the pointer over the field), unlocks it, and the
+    ' antenna chosen is saved to both.
+    <Fact>
+    Public Sub MultiEditChannelsPressOnAGreyedFieldUnlocksIt()
+        EditPack(Sub(Config)
+                     SelectRow(Config, "tabChannels", "dgChannels", 0)
+                     CType(Child(Config, "dgChannels"), Series_2000_Controls.DataGrid).Select(1)
+                     WhenShown("frmChannel", Sub(Dialog)
+                                                 Dim Field As Control = Child(Dialog, "grpAntenna")
+                                                 Assert.False(Field.Enabled)
+                                                 Dim Place As New Drawing.Point(Field.Width \ 2, Field.Height \ 2)
+                                                 Cursor.Position = Field.PointToScreen(Place)
+                                                 GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Dialog, {New MouseEventArgs(MouseButtons.Left, 1, Place.X, Place.Y, 0)})
+                                                 Assert.True(Field.Enabled)
+                                                 CType(Child(Dialog, "radAnt2"), RadioButton).Checked = True
+                                                 Click(Dialog, "btnOK")
+                                             End Sub)
+                     Click(Config, "btnEditChannel")
+                 End Sub, "INSERT INTO Channel (ClientID, ChannelNumber, RXFrequency, TXFrequency, Mode, PowerSelect, Antenna, SelcallType) SELECT ClientID, 2, RXFrequency, TXFrequency, Mode, PowerSelect, 1, SelcallType FROM Channel")
+        Assert.Equal(2L, Group.Scalar("SELECT COUNT(*) FROM Channel WHERE Antenna = 1"))
+    End Sub
+
     ' The text a message box shows.
     Private Shared Function MessageOf(ByVal Box As Form) As String
         Dim Texts As New List(Of String)

@@ -9,6 +9,15 @@ Partial Public Class frmDialog
         'Add any initialization after the InitializeComponent() call
     End Sub
 
+    ''' <summary>
+    ''' Mono hands a press on a disabled control to the form in the control's own coordinates, so
+    ''' the form's MouseDown handlers are given the pointer's place on the form.
+    ''' </summary>
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Dim Place As Point = Me.PointToClient(Control.MousePosition)
+        MyBase.OnMouseDown(New MouseEventArgs(e.Button, e.Clicks, Place.X, Place.Y, e.Delta))
+    End Sub
+
     '****************************************************************************************
     '*** WARNING
     '*** The following procedures are just facades for standard methods and may be replaced

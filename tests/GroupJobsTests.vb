@@ -39,9 +39,12 @@ Public Class GroupJobsTests
         Dim Group As New GroupDatabase()
         Dim Ini As IniManager = Group.StartupIni()
         Ini.SetValue("Startup", "PaperMarginLeft", 50)
+        Ini.SetValue("Startup", "WindowLocationX", 100)
+        Ini.SetValue("Startup", "WindowLocationY", 150)
         Ini.Save()
 
         Dim Window As frmMain = Group.ShowMainWindow()
+        Assert.Equal(New Drawing.Point(100, 150), Window.Location)
         Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
         Assert.Equal("Clients: 0", Window.Controls("lblClientCountInfo").Text)
         Window.Close()
@@ -56,6 +59,22 @@ Public Class GroupJobsTests
         Assert.Equal(Group.Filename, Filename)
         Assert.Equal(3, Port)
         Assert.Equal(50, Margin)
+    End Sub
+
+    <Fact>
+    Public Sub CloseGroupEmptiesTheGrid()
+        Dim Group As New GroupDatabase()
+        ClientJobsTests.AddClient(Group, "North")
+        ClientJobsTests.AddClient(Group, "South")
+        Group.StartupIni().Save()
+        Dim Window As frmMain = Group.ShowMainWindow()
+        Dim Grid As System.Windows.Forms.Control = Window.Controls("dgClients")
+        Dim Rows = Function() CType(GetType(System.Windows.Forms.DataGrid).GetProperty("DataGridRows", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Grid), Array).Length
+        Assert.Equal(2, Rows())
+        Choose(Window, "File", "Close")
+        Assert.Equal("2060 Remote Supervisory Software", Window.Text)
+        Assert.Equal(0, Rows())
+        Window.Close()
     End Sub
 
 End Class

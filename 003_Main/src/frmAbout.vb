@@ -28,7 +28,9 @@ Public Class frmAbout
 
     Private Sub CompanyURL_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles CompanyURL.LinkClicked
         ' The link target is the label's own text, so editing the label changes where it goes.
-        System.Diagnostics.Process.Start(CompanyURL.Text)
+        ' ShowHelp opens a web address in the default browser, and under Mono in the viewer named by
+        ' MONO_HELP_VIEWER, where Process.Start cannot open one.
+        Help.ShowHelp(Me, CompanyURL.Text)
         Return
     End Sub
 

@@ -155,6 +155,8 @@ Public Class frmMain
         ' and height were. A partial entry leaves the designer default.
         If m_ini_manager.GetValue(INI__STARTUP_CATEGORY, "WindowLocationX", WindowLocation.X) Then
             If m_ini_manager.GetValue(INI__STARTUP_CATEGORY, "WindowLocationY", WindowLocation.Y) Then
+                ' Mono applies the start position after Load, so it is made manual here.
+                Me.StartPosition = FormStartPosition.Manual
                 Me.Location = WindowLocation
             End If
         End If
@@ -780,6 +782,8 @@ Public Class frmMain
         ' update GUI
         AssignTitle(ConstructGroupPath(m_group_directory, m_group_filename), m_group_filename)
         PopulateGUI()
+        ' The list was cleared in place, so the grid is told that its rows went.
+        Me.dgClients.CurrencyManager.Refresh()
 
     End Sub
 

@@ -195,16 +195,22 @@ Public Class PackJobsTests
         Assert.Equal("1|4|1000|1999|4; 1|6|0|999999|0", Group.Rows("PhoneAccess"))
     End Sub
 
-    <Fact>
-    Public Sub EditALEPhoneAccess()
+    ' Sets the access level Level on row Row of the ALE Phone or Txcvr Access tab, through its
+    ' edit dialog.
+    Private Sub EditALEAccess(ByVal Access As String, ByVal Row As Integer, ByVal Level As Integer)
         EditPack(Sub(Config)
-                     SelectRow(Config, "tabALEPhoneAccess", "dgALEPhoneAccess", 1)
+                     SelectRow(Config, "tabALE" & Access & "Access", "dgALE" & Access & "Access", Row)
                      WhenShown("frmALEAccess", Sub(Dialog)
-                                                   CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 4
+                                                   CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = Level
                                                    Click(Dialog, "btnOK")
                                                End Sub)
-                     Click(Config, "btnEditALEPhoneAccess")
+                     Click(Config, "btnEditALE" & Access & "Access")
                  End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditALEPhoneAccess()
+        EditALEAccess("Phone", 1, 4)
         Assert.Equal(4L, Convert.ToInt64(Group.Scalar("SELECT AccessLevel FROM ALEPhoneAccess WHERE Slot = 1")))
         Assert.Equal(1L, Group.Scalar("SELECT COUNT(*) FROM ALEPhoneAccess WHERE AccessLevel <> 0"))
     End Sub
@@ -295,14 +301,7 @@ Public Class PackJobsTests
 
     <Fact>
     Public Sub EditALETxcvrAccess()
-        EditPack(Sub(Config)
-                     SelectRow(Config, "tabALETxcvrAccess", "dgALETxcvrAccess", 2)
-                     WhenShown("ALE Txcvr Access Configuration", Sub(Dialog)
-                                                                     CType(Child(Dialog, "cboAccessLevel"), ComboBox).SelectedIndex = 1
-                                                                     Click(Dialog, "btnOK")
-                                                                 End Sub)
-                     Click(Config, "btnEditALETxcvrAccess")
-                 End Sub)
+        EditALEAccess("Txcvr", 2, 1)
         Assert.Equal(1L, Convert.ToInt64(Group.Scalar("SELECT AccessLevel FROM ALETxcvrAccess WHERE Slot = 2")))
     End Sub
 

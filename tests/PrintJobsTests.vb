@@ -47,11 +47,11 @@ Public Class PrintJobsTests
         Window.Close()
         Lines = CType(Field("m_line_list"), ArrayList).Cast(Of String)().ToList()
         Assert.Equal(Lines.Count, CInt(Field("m_line")))
-        Dim Pages As New List(Of PreviewPage), Printed As List(Of String) = Lines
+        Dim Pages As New List(Of PreviewPage)
         For Page As Integer = 0 To LastLines.Count - 1
             Dim First As Integer = If(Page = 0, 0, LastLines(Page - 1))
             Pages.Add(New PreviewPage With {.TextRows = TextRows(CType(Controller.GetPreviewPageInfo()(Page).Image, Drawing.Bitmap)),
-                                            .Lines = Printed.Skip(First).Take(LastLines(Page) - First).ToList(),
+                                            .Lines = Lines.Skip(First).Take(LastLines(Page) - First).ToList(),
                                             .LinesThatFit = Fits(Page)})
         Next
         Return Pages

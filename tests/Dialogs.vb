@@ -31,6 +31,11 @@ Public Module Dialogs
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(Descendants(C)))
     End Function
 
+    ' Raises a double-click on the control, as the second press of a double-click does.
+    Public Sub DoubleClick(ByVal Target As Control)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
+    End Sub
+
     ' Clicks the button labelled Text, as on a message box.
     Public Sub Press(ByVal Dialog As Form, ByVal Text As String)
         Descendants(Dialog).OfType(Of Button)().First(Function(B) B.Text.Replace("&", "") = Text).PerformClick()

@@ -106,6 +106,27 @@ Public Class GroupDatabaseTests
         Assert.Equal(New String() {"0044", "011", "09"}, Prefixes.Cast(Of DSTDPrefix)().Select(Function(Prefix) Prefix.Prefix).ToArray())
     End Sub
 
+    ' A range inside an earlier one of its length is dropped, and a later range that overlaps
+    ' the earlier one starts after it, for secure keys as for access ranges.
+    <Fact>
+    Public Sub RangesInsideAnEarlierRangeAreDroppedAndTheNextOneStartsAfterIt()
+        Group.Execute("INSERT INTO SecureKey (ClientID, IDLength, StartID, EndID, CallKey) VALUES (1, 4, 0, 999, 11), (1, 4, 100, 200, 22), (1, 4, 300, 1200, 33), (1, 6, 0, 999999, 44)")
+        Group.Execute("INSERT INTO PhoneAccess (ClientID, IDLength, StartID, EndID, AccessLevel) VALUES (1, 4, 0, 999, 1), (1, 4, 100, 200, 2), (1, 4, 300, 1200, 3), (1, 6, 0, 999999, 4)")
+        Dim Keys As New DSecureKeyCollection(Group.ConnectionString, 1)
+        Dim Access As New DPhoneAccessCollection(Group.ConnectionString, 1)
+        For Each Ranges As DCollectionBase In New DCollectionBase() {Keys, Access}
+            Ranges.Load()
+        Next
+        Keys.Refactor(1)
+        Keys.Optimise(1)
+        Keys.SaveChanges()
+        Access.Refactor(1)
+        Access.Optimise(1)
+        Access.SaveChanges()
+        Assert.Equal("1|4|0|999|11; 1|4|1000|1200|33; 1|6|0|999999|44", Group.Rows("SecureKey"))
+        Assert.Equal("1|4|0|999|1; 1|4|1000|1200|3; 1|6|0|999999|4", Group.Rows("PhoneAccess"))
+    End Sub
+
     <Fact>
     Public Sub ChannelLoadAddsAntennaToAnOldChannelTable()
         Group.Execute("ALTER TABLE Channel DROP COLUMN Antenna")

@@ -43,7 +43,14 @@ Public Class GroupJobsTests
         Ini.SetValue("Startup", "WindowLocationY", 150)
         Ini.Save()
 
-        Dim Window As frmMain = Group.ShowMainWindow()
+        ' The group opens on a thread of its own; its splash closes on the window's thread.
+        System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = True
+        Dim Window As frmMain
+        Try
+            Window = Group.ShowMainWindow()
+        Finally
+            System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+        End Try
         Assert.Equal(New Drawing.Point(100, 150), Window.Location)
         Assert.Equal("2060 Remote Supervisory Software - group.bsg", Window.Text)
         Assert.Equal("Clients: 0", Window.Controls("lblClientCountInfo").Text)
@@ -74,6 +81,7 @@ Public Class GroupJobsTests
         Choose(Window, "File", "Close")
         Assert.Equal("2060 Remote Supervisory Software", Window.Text)
         Assert.Equal(0, Rows())
+        DoubleClick(Grid)
         Window.Close()
     End Sub
 

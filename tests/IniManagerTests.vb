@@ -44,6 +44,22 @@ Public Class IniManagerTests
         Assert.Equal(120, Width)
     End Sub
 
+    ' A hand-edited file whose last line has no line break keeps that line, and a key set in
+    ' its last section goes on a line of its own.
+    <Fact>
+    Public Sub LastLineWithoutALineBreakIsKept()
+        Dim IniPath As String = NewIniPath()
+        IO.File.WriteAllText(IniPath, "[Startup]" & vbCrLf & "COMPort = 3")
+        Dim Ini As New IniManager(IniPath)
+        Ini.SetValue("Startup", "ConnectionType", "Modem")
+        Ini.Save()
+        Assert.Equal("[Startup]" & vbCrLf & "COMPort = 3" & vbCrLf & "ConnectionType = Modem" & vbCrLf, IO.File.ReadAllText(IniPath).TrimStart())
+        IO.File.WriteAllText(IniPath, "[Startup]" & vbCrLf & "COMPort = 3")
+        Dim Unchanged As New IniManager(IniPath)
+        Unchanged.Save()
+        Assert.Equal("[Startup]" & vbCrLf & "COMPort = 3" & vbCrLf, IO.File.ReadAllText(IniPath).TrimStart())
+    End Sub
+
     <Fact>
     Public Sub DelimitedPortListsRoundTrip()
         Assert.Equal("1,3,12,", IniManager.DelimitedDataFromArray(New Integer() {1, 3, 12}))

@@ -154,6 +154,24 @@ Public Class InterconnectJobsTests : Implements IDisposable
         Assert.True(Shown)
     End Sub
 
+    ' With no connection type there is no port to reach: both billing jobs say so.
+    <Fact>
+    Public Sub BillingWithoutAConnectionTypeSaysSo()
+        WhenShown("Connection Error", Sub(Dialog) Press(Dialog, "OK"))
+        Dim Window As frmMain = MainWindow("")
+        Dim Shown As New List(Of String)
+        Dim Answer = Function(Title As String) Sub(Dialog As Form)
+                                                    Shown.Add(Title)
+                                                    Press(Dialog, "OK")
+                                                End Sub
+        WhenShown("Reset Billing Error", Answer("Reset Billing Error"))
+        Choose(Window, "Interconnect", "Billing Data", "Reset")
+        WhenShown("Download Billing Error", Answer("Download Billing Error"))
+        Choose(Window, "Interconnect", "Billing Data", "Download...")
+        Window.Close()
+        Assert.Equal({"Reset Billing Error", "Download Billing Error"}, Shown)
+    End Sub
+
     <Fact>
     Public Sub ModemConnectsWithTheRightPinAndDisconnectHangsUp()
         StartDevice(Modem:=True)

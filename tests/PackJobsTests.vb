@@ -120,7 +120,7 @@ Public Class PackJobsTests
     End Function
 
     ' A stored channel with its Rx frequency out of range is listed on OK: No keeps the dialog
-    ' open with nothing saved, Yes saves.
+    ' open with nothing saved (also when closing with Yes to saving), Yes saves.
     <Fact>
     Public Sub OKListsTheErrorsAndSavesOnlyOnYes()
         Dim Messages As New List(Of String)
@@ -139,9 +139,13 @@ Public Class PackJobsTests
                      Click(Config, "btnOK")
                      Assert.True(Config.Visible)
                      Assert.Equal("", Group.Rows("TollFreePrefixes"))
+                     WhenShown("MessageBoxForm", Sub(Box) Press(Box, "Yes"))
+                     WhenShown("WARNING - Configuration Error", Answer("No"))
+                     Config.Close()
+                     Assert.True(Config.Visible)
                      WhenShown("WARNING - Configuration Error", Answer("Yes"))
                  End Sub, "UPDATE Channel SET RXFrequency = 100000")
-        Assert.Equal(2, Messages.Count)
+        Assert.Equal(3, Messages.Count)
         Assert.Contains("Channels Tab - Invalid Rx Frequency... Channel ""1"" must have its Rx Frequency between 500 and 30000", Messages(0))
         Assert.Equal("1|1800", Group.Rows("TollFreePrefixes"))
     End Sub
@@ -246,6 +250,7 @@ Public Class PackJobsTests
         Assert.Equal("4|500|500|1000|4000|1000|4000", Group.Scalar("SELECT Country || '|' || BusyOnTime || '|' || BusyOffTime || '|' || RingOnTime1 || '|' || RingOffTime1 || '|' || RingOnTime2 || '|' || RingOffTime2 FROM SystemSettings"))
     End Sub
 
+    ' A range inside another is cut out of it; both pieces left stay with the client.
     <Fact>
     Public Sub InsertSecureKeyRange()
         EditPack(Sub(Config)
@@ -258,8 +263,23 @@ Public Class PackJobsTests
                                                              Click(Dialog, "btnOK")
                                                          End Sub)
                      Click(Config, "btnInsertSecureKey")
-                 End Sub)
-        Assert.Contains("1|4|100|200|77", Group.Rows("SecureKey"))
+                 End Sub, "UPDATE SecureKey SET CallKey = 5")
+        Assert.Equal("1|4|0|99|5; 1|4|100|200|77; 1|4|201|9999|5; 1|6|0|999999|5", Group.Rows("SecureKey"))
+    End Sub
+
+    ' A double-click on the channel grid with no channel in it opens nothing.
+    <Fact>
+    Public Sub DoubleClickOnAnEmptyChannelGridOpensNothing()
+        Dim Failure As Exception = Nothing
+        EditPack(Sub(Config)
+                     ShowTab(Config, "tabChannels")
+                     Try
+                         DoubleClick(Child(Config, "dgChannels"))
+                     Catch Ex As Exception
+                         Failure = Ex
+                     End Try
+                 End Sub, "DELETE FROM Channel")
+        Assert.Null(Failure)
     End Sub
 
     ' Both selected rows take the level chosen.

@@ -104,7 +104,8 @@ Public MustInherit Class DAccessCollectionBase
 
         ' Adjacent items of the same length, e.g. 0 to 499 then 300 to 999, become 0 to 499
         ' then 500 to 999. A contained range such as 500 to 700 after 0 to 999 becomes 1000 to
-        ' 700, which IsValid rejects, so Optimise removes it.
+        ' 999, which IsValid rejects, so Optimise removes it, and the next range is compared
+        ' with the earlier end.
         For i = 0 To MyBase.List.Count - 2
             If CType(MyBase.List(i), Object).IDLength = IDLength AndAlso CType(MyBase.List(i + 1), Object).IDLength = IDLength Then
                 ' Equal StartIDs: the later item takes the earlier EndID, making the pair
@@ -112,6 +113,7 @@ Public MustInherit Class DAccessCollectionBase
                 If CType(MyBase.List(i), Object).StartID = CType(MyBase.List(i + 1), Object).StartID Then
                     CType(MyBase.List(i + 1), Object).EndID = CType(MyBase.List(i), Object).EndID
                 ElseIf CType(MyBase.List(i + 1), Object).StartID < CType(MyBase.List(i), Object).EndID + 1 Then
+                    If CType(MyBase.List(i + 1), Object).EndID < CType(MyBase.List(i), Object).EndID Then CType(MyBase.List(i + 1), Object).EndID = CType(MyBase.List(i), Object).EndID
                     CType(MyBase.List(i + 1), Object).StartID = CType(MyBase.List(i), Object).EndID + 1
                 End If
             End If

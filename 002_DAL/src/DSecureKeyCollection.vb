@@ -127,7 +127,10 @@ Public Class DSecureKeyCollection
                     '(i+1) ID does not overlap with ID
                     If (CType(List.Item(i + 1), Object).StartID < (CType(List.Item(i), Object).EndID + 1)) Then
                         ' Overlap is removed by moving the later start past the earlier end,
-                        ' e.g. 0-499 followed by 300-999 becomes 500-999.
+                        ' e.g. 0-499 followed by 300-999 becomes 500-999. A range inside the
+                        ' earlier one, such as 100-200, becomes 500-499, which IsValid rejects,
+                        ' and the next range is compared with the earlier end.
+                        If (CType(List.Item(i + 1), Object).EndID < CType(List.Item(i), Object).EndID) Then CType(List.Item(i + 1), Object).EndID = CType(List.Item(i), Object).EndID
                         CType(List.Item(i + 1), Object).StartID = CType(List.Item(i), Object).EndID + 1
                     End If
                 End If

@@ -283,6 +283,9 @@ Public Class ClientWorker_Connect
 			' terminator arrives, so capture_data must be searched to tell CONNECT from the
 			' failure results.
 			If m_com_transport.SendCommand(String.Format("ATDTW{0};" & vbCr, m_phone_number), New String() {"OK" & vbCrLf}, New String() {"CONNECT", "NO CARRIER", "ERROR", "NO DIALTONE", "BUSY", "NO ANSWER"}, 0, vbCrLf, capture_data) = TransportResultEnum.TRANSPORTRESULT_OK Then
+				' The dial has ended: no kick is due any more, and none is offered.
+				m_timer.Stop()
+				m_kickmodemOnSpecialEvent = False
 				' CONNECT is tested first. None of the failure strings contains it, so the
 				' order of the later checks does not matter.
 				If capture_data.IndexOf("CONNECT") <> -1 Then
@@ -367,6 +370,8 @@ Public Class ClientWorker_Connect
 					Exit Sub
 				End If
 			Else
+				m_timer.Stop()
+				m_kickmodemOnSpecialEvent = False
 				Me.SetTaskAsFailed(message, New String() {"No Response"})
 
 				m_com_transport.ClosePort()
@@ -376,6 +381,7 @@ Public Class ClientWorker_Connect
 		Catch ex As Exception
 			Me.SetTaskAsFailed(message, New String() {"Please check that the port is not in use by another program", "Please check the physical connection"})
 
+			m_com_transport.Connected = False
 			m_com_transport.ClosePort()
 
 			Exit Sub

@@ -28,14 +28,14 @@ Partial Public Class frmConfig
         If (l_errors.Count > 0) Then
             For l = 0 To l_errors.Count - 1
                 err_messages &= String.Format("{0} - {1}", l_errors(l).ErrorGroup, l_errors(l).ErrorMessage)
-                If (Not l_errors(l) Is Nothing) Then
+                If (Not l_errors(l) Is Nothing) AndAlso (Not l_errors(l).SpecificErrorMessage Is Nothing) Then
                     err_messages &= String.Format("... {0}", l_errors(l).SpecificErrorMessage)
                 End If
                 err_messages &= vbCrLf
 
                 ' At most 20 entries are listed (indices 0 to 19). For example, with 25 errors the
                 ' first 20 are shown, followed by the overflow note.
-                If (l = 19) Then
+                If (l = 19) AndAlso (l_errors.Count > 20) Then
                     err_messages &= "(more errors than can be displayed)"
                     err_messages &= vbCrLf
                     Exit For
@@ -108,8 +108,9 @@ Partial Public Class frmConfig
             Select Case frmConfig.Msgbox("Do you want to save the changes?", MsgBoxStyle.YesNoCancel, Me.Text)
                 Case MsgBoxResult.Yes
                     ' Yes runs the same path as OK, including the error confirmation and the
-                    ' progress dialog.
+                    ' progress dialog. The form stays open unless that saved the group.
                     btnOK.PerformClick()
+                    e.Cancel = (Me.DialogResult <> Windows.Forms.DialogResult.OK)
                 ' No closes the form without saving.
                 Case MsgBoxResult.No
                 Case Else
@@ -272,7 +273,7 @@ Partial Public Class frmConfig
                 End If
                 l_optimisation_messages &= vbCrLf
 
-                If (opt_l = 19) Then
+                If (opt_l = 19) AndAlso (l_optimisations.Count > 20) Then
                     l_optimisation_messages &= "(more optimisations than can be displayed)"
                     Exit For
                 End If
@@ -290,7 +291,7 @@ Partial Public Class frmConfig
                 End If
                 l_error_messages &= vbCrLf
 
-                If (l = 19) Then
+                If (l = 19) AndAlso (l_errors.Count > 20) Then
                     l_error_messages &= "(more errors than can be displayed)"
                     Exit For
                 End If

@@ -322,7 +322,10 @@ Partial Public Class frmConfig
     End Sub
 
     Private Sub dgChannels_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dgChannels.DoubleClick
-        Me.dgChannels_EditSelectedItems()
+        ' As with Enter, only while Edit is enabled (a row is selected).
+        If (Me.btnEditChannel.Enabled = True) Then
+            Me.dgChannels_EditSelectedItems()
+        End If
     End Sub
     Private Sub dgChannels_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgChannels.KeyDown
         If (e.KeyCode = Keys.Enter) Then

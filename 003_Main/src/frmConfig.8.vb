@@ -582,6 +582,7 @@ Partial Public Class frmConfig
             If m_d_secure_key_list(x).IDLength = IDLength AndAlso m_d_secure_key_list(x).StartID < StartID AndAlso m_d_secure_key_list(x).EndID > EndID Then
                 ' Create a new item for the right hand slice.
                 new_item = CType(m_d_secure_key_list.CreateDItem(), DSecureKeyItem)
+                new_item.ClientID = m_d_client.ID
                 new_item.IDLength = IDLength
                 new_item.StartID = EndID + 1
                 new_item.EndID = m_d_secure_key_list(x).EndID
@@ -625,8 +626,7 @@ Partial Public Class frmConfig
 
         ' Create the new item.
         new_item = CType(m_d_secure_key_list.CreateDItem(), DSecureKeyItem)
-        ' Only this row has ClientID set here. The Key comes from the caller, not from any
-        ' existing row.
+        ' The Key comes from the caller, not from any existing row.
         new_item.ClientID = m_d_client.ID
         new_item.IDLength = IDLength
         new_item.StartID = StartID

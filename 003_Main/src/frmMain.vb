@@ -322,6 +322,8 @@ Public Class frmMain
                 If ComPort > 0 Then
                     panPortInfo.Text &= " "
                 End If
+            Case Else
+                panPortInfo.Text = ""
         End Select
         If ComPort > 0 Then
             panPortInfo.Text &= String.Format("(COM{0})", ComPort)
@@ -1232,7 +1234,14 @@ Public Class frmMain
                     Dialog = New Series_2000_Controls.frmProgress(CloneWorker)
                     Dialog.ShowDialog(Me)
 
-                    If CloneWorker.TaskFailed Then
+                    If CloneWorker.TaskCancelled Then
+
+                        ' a cancel keeps what was saved; copies not yet saved are dropped
+                        m_d_client_list.RejectChanges()
+                        m_d_client_list.PopulateDList()
+                        PopulateGUI()
+
+                    ElseIf CloneWorker.TaskFailed Then
 
                         ' display the error message
                         DisplayError("Import Client Error", CloneWorker.ErrorMessage, CloneWorker.ErrorSuggestedAction)
@@ -1277,7 +1286,8 @@ Public Class frmMain
 
     ''' <summary>
     ''' Clones the current row ItemsToCreate times within the same group. m_d_client_list is
-    ''' both source and target and is replaced by the worker's reloaded list on success.
+    ''' both source and target and is replaced by the worker's reloaded list on success. After a
+    ''' cancel it keeps the copies that were saved.
     ''' </summary>
     Private Sub CloneClient()
 
@@ -1305,7 +1315,14 @@ Public Class frmMain
             ProgressDialog = New Series_2000_Controls.frmProgress(Worker)
             ProgressDialog.ShowDialog(Me)
 
-            If Worker.TaskFailed Then
+            If Worker.TaskCancelled Then
+
+                ' a cancel keeps what was saved; copies not yet saved are dropped
+                m_d_client_list.RejectChanges()
+                m_d_client_list.PopulateDList()
+                PopulateGUI()
+
+            ElseIf Worker.TaskFailed Then
 
                 ' display the error message
                 DisplayError("Clone Client Error", Worker.ErrorMessage, Worker.ErrorSuggestedAction)
@@ -1538,7 +1555,10 @@ Public Class frmMain
         Dim ErrorDetails() As String = Nothing
 
         ' ensure we have a com transport selected
-        If Not m_com_transport.ValidateTransport(ErrorMessage, ErrorDetails) Then
+        If m_com_transport Is Nothing Then
+            DisplayError("Reset Billing Error", "No Connection Type Selected", "Select a Connection Type from the File -> Setup Port menu")
+            Exit Sub
+        ElseIf Not m_com_transport.ValidateTransport(ErrorMessage, ErrorDetails) Then
             DisplayError("Reset Billing Error", ErrorMessage, ErrorDetails)
             Exit Sub
         End If
@@ -1580,7 +1600,10 @@ Public Class frmMain
         Dim ErrorDetails() As String = Nothing
 
         ' check to see if we have a com transport selected 
-        If Not m_com_transport.ValidateTransport(ErrorMessage, ErrorDetails) Then
+        If m_com_transport Is Nothing Then
+            DisplayError("Download Billing Error", "No Connection Type Selected", "Select a Connection Type from the File -> Setup Port menu")
+            Exit Sub
+        ElseIf Not m_com_transport.ValidateTransport(ErrorMessage, ErrorDetails) Then
             DisplayError("Download Billing Error", ErrorMessage, ErrorDetails)
             Exit Sub
         End If
@@ -2041,8 +2064,10 @@ Public Class frmMain
         ByVal e As System.EventArgs) _
         Handles dgClients.DoubleClick
 
-        ' Double-click opens the pack for the current row whatever the selection.
-        ConfigureInterconnect()
+        ' Double-click opens the pack of the selected row, as Enter does, while Edit Pack is enabled.
+        If itmConfig.Enabled Then
+            ConfigureInterconnect()
+        End If
 
     End Sub
 

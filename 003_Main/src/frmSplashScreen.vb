@@ -59,16 +59,19 @@ Public Class frmSplashScreen
 #End Region
 
     ''' <summary>
-    ''' Runs on the thread started in Load, not on the form's own thread.
+    ''' Runs on the thread started in Load, not on the form's own thread, so the form is closed
+    ''' on its own thread.
     ''' </summary>
     Public Sub ActivateTask()
         'Do the work
         m_worker.DoWork()
 
         'Tell the form it's done the requried task
-        Me.PercentComplete = 100
-        Me.Close()
-        Me.Invalidate()
+        Me.Invoke(Sub()
+                      Me.PercentComplete = 100
+                      Me.Close()
+                      Me.Invalidate()
+                  End Sub)
     End Sub
     Private Sub frmSplashScreen_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Load returns straight away, so the form can show while DoWork runs.

@@ -25,6 +25,9 @@ Public Class IniManager
         Next
 
         IniData = LoadedIniString.ToString()
+        ' A last line without its line break, as a hand-edited file may have, gets one, so that
+        ' Save keeps it and a new member does not join it.
+        If IniData.Length > 0 AndAlso Not IniData.EndsWith(LINESEPARATOR) Then IniData &= LINESEPARATOR
     End Sub
 
     Property IniLocationAndName() As String

@@ -1236,10 +1236,12 @@ Public Class frmMain
 
                     If CloneWorker.TaskCancelled Then
 
-                        ' a cancel keeps what was saved; copies not yet saved are dropped
+                        ' a cancel keeps what was saved; copies not yet saved are dropped, and the
+                        ' grid is told how many rows the list now holds
                         m_d_client_list.RejectChanges()
                         m_d_client_list.PopulateDList()
                         PopulateGUI()
+                        dgClients.CurrencyManager.Refresh()
 
                     ElseIf CloneWorker.TaskFailed Then
 
@@ -1317,10 +1319,12 @@ Public Class frmMain
 
             If Worker.TaskCancelled Then
 
-                ' a cancel keeps what was saved; copies not yet saved are dropped
+                ' a cancel keeps what was saved; copies not yet saved are dropped, and the
+                ' grid is told how many rows the list now holds
                 m_d_client_list.RejectChanges()
                 m_d_client_list.PopulateDList()
                 PopulateGUI()
+                dgClients.CurrencyManager.Refresh()
 
             ElseIf Worker.TaskFailed Then
 

@@ -1236,12 +1236,8 @@ Public Class frmMain
 
                     If CloneWorker.TaskCancelled Then
 
-                        ' a cancel keeps what was saved; copies not yet saved are dropped, and the
-                        ' grid is told how many rows the list now holds
-                        m_d_client_list.RejectChanges()
-                        m_d_client_list.PopulateDList()
-                        PopulateGUI()
-                        dgClients.CurrencyManager.Refresh()
+                        ' a cancel keeps what was saved
+                        ShowSavedClients()
 
                     ElseIf CloneWorker.TaskFailed Then
 
@@ -1287,6 +1283,19 @@ Public Class frmMain
     End Sub
 
     ''' <summary>
+    ''' After a cancelled clone or import: copies not yet saved are dropped from the list, and
+    ''' the grid is told how many rows the list now holds.
+    ''' </summary>
+    Private Sub ShowSavedClients()
+
+        m_d_client_list.RejectChanges()
+        m_d_client_list.PopulateDList()
+        PopulateGUI()
+        dgClients.CurrencyManager.Refresh()
+
+    End Sub
+
+    ''' <summary>
     ''' Clones the current row ItemsToCreate times within the same group. m_d_client_list is
     ''' both source and target and is replaced by the worker's reloaded list on success. After a
     ''' cancel it keeps the copies that were saved.
@@ -1319,12 +1328,8 @@ Public Class frmMain
 
             If Worker.TaskCancelled Then
 
-                ' a cancel keeps what was saved; copies not yet saved are dropped, and the
-                ' grid is told how many rows the list now holds
-                m_d_client_list.RejectChanges()
-                m_d_client_list.PopulateDList()
-                PopulateGUI()
-                dgClients.CurrencyManager.Refresh()
+                ' a cancel keeps what was saved
+                ShowSavedClients()
 
             ElseIf Worker.TaskFailed Then
 

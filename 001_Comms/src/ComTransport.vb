@@ -92,8 +92,6 @@ Public MustInherit Class ComTransport
     Protected Const XON As Char = Chr(17)
     Protected Const XOFF As Char = Chr(19)
 
-    Private FileStream As System.IO.FileStream
-
     Private m_com_mode As ComModeEnum
     Private m_com_data As System.Text.StringBuilder
     ''' <summary>

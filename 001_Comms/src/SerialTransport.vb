@@ -1,5 +1,3 @@
-Imports DesktopSerialIO
-
 ''' <summary>
 ''' Serial link at 115200 bit/s that opens the port for each operation and closes it afterwards, so
 ''' the port is held only for one exchange.

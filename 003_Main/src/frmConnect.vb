@@ -75,19 +75,19 @@ Public Class frmConnect
     ''' <summary>
     ''' MsgResult passes the user's Abort, Retry or Ignore choice back to the worker.
     ''' </summary>
-    Private Sub m_worker_ShowWarning(ByVal Warning As String, ByVal SpecficPoints() As String, ByRef MsgResult As MsgBoxResult) Handles m_worker.ShowWarning
+    Private Sub m_worker_ShowWarning(ByVal Warning As String, ByVal SpecificPoints() As String, ByRef MsgResult As MsgBoxResult) Handles m_worker.ShowWarning
         Dim Msg As String = Warning
         ' Expand out specific points
-        If Not SpecficPoints Is Nothing Then
+        If Not SpecificPoints Is Nothing Then
             Msg &= vbCrLf
-            For i As Integer = 0 To SpecficPoints.Length - 1
+            For i As Integer = 0 To SpecificPoints.Length - 1
                 Msg &= vbCrLf
                 ' Limit the number of points reported
                 If i = 19 Then
                     Msg &= "(more points than can be displayed)"
                     Exit For
                 Else
-                    Msg &= "- " + SpecficPoints(i)
+                    Msg &= "- " + SpecificPoints(i)
                 End If
             Next
         End If

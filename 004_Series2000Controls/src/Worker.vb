@@ -2,7 +2,7 @@ Public MustInherit Class Worker
 
     Protected m_title As String
 
-    Public Event ShowWarning(ByVal Warning As String, ByVal SpecficPoints() As String, ByRef MsgResult As MsgBoxResult)
+    Public Event ShowWarning(ByVal Warning As String, ByVal SpecificPoints() As String, ByRef MsgResult As MsgBoxResult)
     Public Event PercentChanged(ByVal Value As Integer)
     Public Event AllowCancelChanged(ByVal Value As Boolean)
     Public Event ResultChanged(ByVal Result As String)
@@ -102,12 +102,12 @@ Public MustInherit Class Worker
 
     Public Function QueryContinue( _
         ByVal Warning As String, _
-        ByVal SpecficPoints() As String) As MsgBoxResult
-        Dim lngResult As MsgBoxResult
+        ByVal SpecificPoints() As String) As MsgBoxResult
+        Dim MsgResult As MsgBoxResult
         ' Handlers set MsgResult by reference. With several handlers the last one wins, and with
         ' none the result stays 0, which matches no MsgBoxResult member.
-        RaiseEvent ShowWarning(Warning, SpecficPoints, lngResult)
-        Return lngResult
+        RaiseEvent ShowWarning(Warning, SpecificPoints, MsgResult)
+        Return MsgResult
     End Function
 
 End Class

@@ -125,8 +125,8 @@ Public Class IniManager
     ' Nuevo miembro
     Private Sub NewMember(ByVal Member As String, _
        ByVal MemberIndex As Integer, ByVal Value As Object)
-        Dim DataEnd As String = IniData.Substring(0, MemberIndex)
-        Dim DataBegin As String = IniData.Substring(MemberIndex)
+        Dim DataBefore As String = IniData.Substring(0, MemberIndex)
+        Dim DataAfter As String = IniData.Substring(MemberIndex)
         Dim MemberString As String
         If Value Is Nothing Then
             MemberString = String.Format("{0} = {1}", Member, _
@@ -136,7 +136,7 @@ Public Class IniManager
                Value.ToString()) & LINESEPARATOR
         End If
         ' The new line always ends in LINESEPARATOR, so the member lookup can split lines on it.
-        IniData = DataEnd + MemberString + DataBegin
+        IniData = DataBefore + MemberString + DataAfter
     End Sub
 
     ' Localiza indices de categoria
@@ -259,9 +259,9 @@ Public Class IniManager
        ByVal startMemberIndex As Integer, _
        ByVal endMemberIndex As Integer, _
        ByVal Value As Object)
-        Dim DataEnd As String = IniData.Substring(0, startMemberIndex)
-        Dim DataBegin As String = IniData.Substring(endMemberIndex)
-        IniData = DataEnd + DataBegin
+        Dim DataBefore As String = IniData.Substring(0, startMemberIndex)
+        Dim DataAfter As String = IniData.Substring(endMemberIndex)
+        IniData = DataBefore + DataAfter
         NewMember(Member, startMemberIndex, Value)
     End Sub
 

@@ -32,7 +32,7 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
         m_line_list.Add(Line)
     End Sub
 
-    Private Sub PrintManager_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles Me.BeginPrint
+    Private Sub PrintDocument_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles Me.BeginPrint
         ' BeginPrint replaces the list, so lines have to be queued with AddLine after it runs.
         m_line = 0
         m_line_list = New ArrayList
@@ -41,9 +41,9 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
         m_fmt = New System.Drawing.StringFormat(StringFormatFlags.NoClip)
     End Sub
 
-    Private Sub PrintManager_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Me.PrintPage
-        Dim RowPrintedCount, LineMinSize, LineSize As Single, LinePrinted As Integer, LineCompleted As Integer, i_Line As Integer
-        i_Line = m_line
+    Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Me.PrintPage
+        Dim RowPrintedCount, LineMinSize, LineSize As Single, LinePrinted As Integer, LineCompleted As Integer, FirstLine As Integer
+        FirstLine = m_line
         ' Mono places printed text in points whatever the page unit, so the page is laid out in
         ' points; the margins are in hundredths of an inch.
         e.Graphics.PageUnit = GraphicsUnit.Point
@@ -110,7 +110,7 @@ Public MustInherit Class PrintDocument : Inherits System.Drawing.Printing.PrintD
 
         ' No further page is requested when nothing fitted, so an oversize line cannot cause
         ' endless blank pages.
-        If (m_line <> i_Line) AndAlso (m_line <> m_line_list.Count) Then
+        If (m_line <> FirstLine) AndAlso (m_line <> m_line_list.Count) Then
             e.HasMorePages = True
         End If
     End Sub

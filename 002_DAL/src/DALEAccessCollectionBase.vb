@@ -40,9 +40,9 @@ Public MustInherit Class DALEAccessCollectionBase
 
         Dim HasSlot As Boolean
 
-        Dim MinSlot As Integer = 0
+        Dim MinSlot As Integer = DALEAccessItemBase.SLOT_MIN
 
-        Dim MaxSlot As Integer = 99
+        Dim MaxSlot As Integer = DALEAccessItemBase.SLOT_MAX
 
         Dim DAccessItem As DALEAccessItemBase
 
@@ -92,9 +92,9 @@ Public MustInherit Class DALEAccessCollectionBase
     Public Function RefactorRequired() As Boolean
         Dim HasSlot As Boolean
 
-        Dim MinSlot As Integer = 0
+        Dim MinSlot As Integer = DALEAccessItemBase.SLOT_MIN
 
-        Dim MaxSlot As Integer = 99
+        Dim MaxSlot As Integer = DALEAccessItemBase.SLOT_MAX
 
         Dim i As Integer, j As Integer
         For i = MinSlot To MaxSlot
@@ -139,10 +139,10 @@ Public MustInherit Class DALEAccessCollectionBase
 
                 'DAccessItem - DAccessItem2
                 'DAccessItem Temp
-                DAccessItem = CType(Me.Item(j), DALEAccessItemBase)
-                DAccessItem2 = CType(Me.Item(j + 1), DALEAccessItemBase)
+                DAccessItem = Me.Item(j)
+                DAccessItem2 = Me.Item(j + 1)
                 If DAccessItem.Slot > DAccessItem2.Slot Then
-                    DAccessItem_Temp = CType(Me.Item(j), DALEAccessItemBase)
+                    DAccessItem_Temp = Me.Item(j)
                     Me.Item(j) = Me.Item(j + 1)
                     Me.Item(j + 1) = DAccessItem_Temp
                 End If

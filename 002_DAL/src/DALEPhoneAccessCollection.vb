@@ -14,8 +14,7 @@ Public Class DALEPhoneAccessCollection
 
 #Region " Methods "
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
-        Dim NewALEPhoneAccess As New DALEPhoneAccessItem(dr)
-        Return NewALEPhoneAccess
+        Return New DALEPhoneAccessItem(dr)
     End Function
 #End Region
 End Class

@@ -13,8 +13,7 @@ Public Class DALETxcvrAccessCollection
     End Sub
 
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
-        Dim NewALETxcvrAccess As New DALETxcvrAccessItem(dr)
-        Return NewALETxcvrAccess
+        Return New DALETxcvrAccessItem(dr)
     End Function
 
 End Class

@@ -51,13 +51,12 @@ Public MustInherit Class DAccessCollectionBase
     ''' </summary>
     Private Sub Refactor(ByVal IDLength As Integer, ByVal ClientID As Integer)
         Dim StartIDMin As Integer = StartIDLimit(IDLength)
-        ' Holds the EndID limit, not a StartID limit.
-        Dim StartIDMax As Integer = EndIDLimit(IDLength)
+        Dim EndIDMax As Integer = EndIDLimit(IDLength)
 
         Dim DAccessItem_SameLength, DAccessItem_MaxEndID As DAccessItemBase
         Dim x As Integer
         For x = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(x), Object).IDLength = IDLength Then
+            If MyBase.List(x).IDLength = IDLength Then
                 DAccessItem_SameLength = CType(MyBase.List(x), DAccessItemBase)
                 Exit For
             End If
@@ -70,15 +69,15 @@ Public MustInherit Class DAccessCollectionBase
             DAccessItem_SameLength.ClientID = ClientID
             DAccessItem_SameLength.IDLength = IDLength
             DAccessItem_SameLength.StartID = StartIDMin
-            DAccessItem_SameLength.EndID = StartIDMax
+            DAccessItem_SameLength.EndID = EndIDMax
 
             PopulateDList()
         End If
         ' Only the first item of the length is looked at; both branches exit.
         For x2 = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(x2), Object).IDLength = IDLength Then
-                If CType(MyBase.List(x2), Object).StartID < StartIDMin Then
-                    CType(MyBase.List(x2), Object).StartID = StartIDMin
+            If MyBase.List(x2).IDLength = IDLength Then
+                If MyBase.List(x2).StartID < StartIDMin Then
+                    MyBase.List(x2).StartID = StartIDMin
                     Exit For
                 End If
                 Exit For
@@ -87,13 +86,13 @@ Public MustInherit Class DAccessCollectionBase
         Dim y As Integer
         ' The last item of the length is taken as the one with the highest EndID.
         For y = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(y), Object).IDLength = IDLength Then
+            If MyBase.List(y).IDLength = IDLength Then
                 DAccessItem_MaxEndID = CType(MyBase.List(y), DAccessItemBase)
             End If
         Next
         If Not DAccessItem_MaxEndID Is Nothing Then
-            If DAccessItem_MaxEndID.EndID > StartIDMax Then
-                DAccessItem_MaxEndID.EndID = StartIDMax
+            If DAccessItem_MaxEndID.EndID > EndIDMax Then
+                DAccessItem_MaxEndID.EndID = EndIDMax
             End If
         End If
 
@@ -107,23 +106,23 @@ Public MustInherit Class DAccessCollectionBase
         ' 999, which IsValid rejects, so Optimise removes it, and the next range is compared
         ' with the earlier end.
         For i = 0 To MyBase.List.Count - 2
-            If CType(MyBase.List(i), Object).IDLength = IDLength AndAlso CType(MyBase.List(i + 1), Object).IDLength = IDLength Then
+            If MyBase.List(i).IDLength = IDLength AndAlso MyBase.List(i + 1).IDLength = IDLength Then
                 ' Equal StartIDs: the later item takes the earlier EndID, making the pair
                 ' identical so the pass below deletes the later one.
-                If CType(MyBase.List(i), Object).StartID = CType(MyBase.List(i + 1), Object).StartID Then
-                    CType(MyBase.List(i + 1), Object).EndID = CType(MyBase.List(i), Object).EndID
-                ElseIf CType(MyBase.List(i + 1), Object).StartID < CType(MyBase.List(i), Object).EndID + 1 Then
-                    If CType(MyBase.List(i + 1), Object).EndID < CType(MyBase.List(i), Object).EndID Then CType(MyBase.List(i + 1), Object).EndID = CType(MyBase.List(i), Object).EndID
-                    CType(MyBase.List(i + 1), Object).StartID = CType(MyBase.List(i), Object).EndID + 1
+                If MyBase.List(i).StartID = MyBase.List(i + 1).StartID Then
+                    MyBase.List(i + 1).EndID = MyBase.List(i).EndID
+                ElseIf MyBase.List(i + 1).StartID < MyBase.List(i).EndID + 1 Then
+                    If MyBase.List(i + 1).EndID < MyBase.List(i).EndID Then MyBase.List(i + 1).EndID = MyBase.List(i).EndID
+                    MyBase.List(i + 1).StartID = MyBase.List(i).EndID + 1
                 End If
             End If
         Next
 
 #Region " Identical DAccessItems "
         For i = 0 To MyBase.List.Count - 2
-            If CType(MyBase.List(i), Object).IDLength = IDLength AndAlso CType(MyBase.List(i + 1), Object).IDLength = IDLength Then
-                If CType(MyBase.List(i), Object).StartID = CType(MyBase.List(i + 1), Object).StartID AndAlso _
-                        CType(MyBase.List(i), Object).EndID = CType(MyBase.List(i + 1), Object).EndID Then
+            If MyBase.List(i).IDLength = IDLength AndAlso MyBase.List(i + 1).IDLength = IDLength Then
+                If MyBase.List(i).StartID = MyBase.List(i + 1).StartID AndAlso _
+                        MyBase.List(i).EndID = MyBase.List(i + 1).EndID Then
                     MyBase.List(i + 1).Delete()
                     Populate = True
                 End If
@@ -143,12 +142,12 @@ Public MustInherit Class DAccessCollectionBase
     ''' </summary>
     Private Function RefactorRequired(ByVal IDLength As Integer) As Boolean
         Dim StartIDMin As Integer = StartIDLimit(IDLength)
-        Dim StartIDMax As Integer = EndIDLimit(IDLength)
+        Dim EndIDMax As Integer = EndIDLimit(IDLength)
 
         Dim DAccessItem_SameLength, DAccessItem_MaxEndID As DAccessItemBase
         Dim x As Integer
         For x = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(x), Object).IDLength = IDLength Then
+            If MyBase.List(x).IDLength = IDLength Then
                 DAccessItem_SameLength = CType(MyBase.List(x), DAccessItemBase)
                 Exit For
             End If
@@ -157,22 +156,20 @@ Public MustInherit Class DAccessCollectionBase
         If DAccessItem_SameLength.StartID < StartIDMin Then Return True
 
         For x = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(x), Object).IDLength = IDLength Then
+            If MyBase.List(x).IDLength = IDLength Then
                 DAccessItem_MaxEndID = CType(MyBase.List(x), DAccessItemBase)
             End If
         Next
         If Not DAccessItem_MaxEndID Is Nothing Then
-            If DAccessItem_MaxEndID.EndID > StartIDMax Then Return True
+            If DAccessItem_MaxEndID.EndID > EndIDMax Then Return True
         End If
 
 #Region " Merge DAccessItems "
         Dim i As Integer
 
-        Dim Populate As Boolean
-
         For i = 0 To MyBase.List.Count - 2
-            If CType(MyBase.List(i), Object).IDLength = IDLength AndAlso CType(MyBase.List(i + 1), Object).IDLength = IDLength Then
-                If CType(MyBase.List(i + 1), Object).StartID < CType(MyBase.List(i), Object).EndID + 1 Then
+            If MyBase.List(i).IDLength = IDLength AndAlso MyBase.List(i + 1).IDLength = IDLength Then
+                If MyBase.List(i + 1).StartID < MyBase.List(i).EndID + 1 Then
                     Return True
                 End If
             End If
@@ -180,7 +177,7 @@ Public MustInherit Class DAccessCollectionBase
 
 #End Region
 
-        Return Populate
+        Return False
     End Function
     ''' <summary>
     ''' Length 6 is checked only when length 4 needs nothing.
@@ -213,7 +210,7 @@ Public MustInherit Class DAccessCollectionBase
         Dim i As Integer
         Dim CountOfDAccessItemsOfSameLength As Integer
         For i = 0 To MyBase.List.Count - 1
-            If CType(MyBase.List(i), Object).IDLength = IDLength Then
+            If MyBase.List(i).IDLength = IDLength Then
                 CountOfDAccessItemsOfSameLength += 1
             End If
         Next
@@ -246,9 +243,9 @@ Public MustInherit Class DAccessCollectionBase
     ''' changed.
     ''' </summary>
     Public Function Optimise(ByVal ClientID As Integer) As Boolean
-        Dim x4 As Boolean = Optimise(4, ClientID)
-        Dim x6 As Boolean = Optimise(6, ClientID)
-        Return x4 Or x6
+        Dim WasItemDeleted4 As Boolean = Optimise(4, ClientID)
+        Dim WasItemDeleted6 As Boolean = Optimise(6, ClientID)
+        Return WasItemDeleted4 Or WasItemDeleted6
     End Function
 
 #End Region

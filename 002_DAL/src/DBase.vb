@@ -298,8 +298,8 @@ Public MustInherit Class DPrefixItemBase
     Const DEFAULT_SITEID As Integer = -1
     Const DEFAULT_PREFIX As String = ""
 
-    Public Sub New(ByRef BarredPrefix As DataRow)
-        MyBase.New(BarredPrefix)
+    Public Sub New(ByRef PrefixItem As DataRow)
+        MyBase.New(PrefixItem)
         ' A null ClientID becomes -1 and a null Prefix becomes "". An empty prefix fails
         ' IsValid_Prefix until it is set.
         If m_dr.Item("ClientID") Is System.DBNull.Value Then ClientID = DEFAULT_SITEID

@@ -28,8 +28,7 @@ Public Class DChannelCollection
 #End Region
 #Region " Methods "
     Public Overrides Function CreateDItem(ByVal dr As DataRow) As DItemBase
-        Dim NewItem As New DChannel(dr)
-        Return NewItem
+        Return New DChannel(dr)
     End Function
 
     ''' <summary>
@@ -62,23 +61,23 @@ Public Class DChannelCollection
         ' This schema check must run before MyBase.Load. FillSchema needs to see the Antenna
         ' column, and the DChannel constructor reads it; without it, building each item
         ' throws.
-        Dim m_conn As New System.Data.OleDb.OleDbConnection(ConnectionString)
-        m_conn.Open()
+        Dim conn As New System.Data.OleDb.OleDbConnection(ConnectionString)
+        conn.Open()
 
-        Dim tables As DataTable
+        Dim AntennaColumns As DataTable
         ' The restrictions are catalog, schema, table and column. No rows back means the
         ' column does not exist yet.
-        tables = m_conn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Columns, _
-                                            New Object() {Nothing, Nothing, TABLE_NAME, "Antenna"})
-        If tables.Rows.Count = 0 Then
+        AntennaColumns = conn.GetOleDbSchemaTable(System.Data.OleDb.OleDbSchemaGuid.Columns, _
+                                                    New Object() {Nothing, Nothing, TABLE_NAME, "Antenna"})
+        If AntennaColumns.Rows.Count = 0 Then
             ' Existing rows get a null Antenna. The DChannel constructor turns that into
             ' ANT_1. Exceptions from opening or altering propagate to the caller instead of
             ' returning False.
-            Dim cmd As New OleDb.OleDbCommand(String.Format("ALTER TABLE {0} ADD {1} Long Integer", TABLE_NAME, "Antenna"), m_conn)
+            Dim cmd As New OleDb.OleDbCommand(String.Format("ALTER TABLE {0} ADD {1} Long Integer", TABLE_NAME, "Antenna"), conn)
             cmd.ExecuteNonQuery()
         End If
 
-        m_conn.Close()
+        conn.Close()
 
         Return MyBase.Load()
     End Function

@@ -26,8 +26,7 @@ Public Class DBarredPrefixCollection
 #End Region
 #Region " Methods "
     Public Overrides Function CreateDItem(ByVal dr As System.Data.DataRow) As DItemBase
-        Dim NewDBarredPrefix As New DBarredPrefix(dr)
-        Return NewDBarredPrefix
+        Return New DBarredPrefix(dr)
     End Function
 #End Region
 End Class

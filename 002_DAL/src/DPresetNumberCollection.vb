@@ -100,8 +100,8 @@ Public Class DPresetNumberCollection
         Next i
 
         'Delete items not OK
-        For Each Item As DPresetNumber In EntriesNotOK
-            Item.Delete()
+        For Each EntryNotOK As DPresetNumber In EntriesNotOK
+            EntryNotOK.Delete()
             PopulateRequired = True
         Next
 

@@ -61,19 +61,19 @@ Public Class DSTDPrefix
     '*                             CONSTRUCTORS                                         *
     '************************************************************************************
 
-    Public Sub New(ByRef BarredPrefix As DataRow)
-        MyBase.New(BarredPrefix)
+    Public Sub New(ByRef STDPrefix As DataRow)
+        MyBase.New(STDPrefix)
     End Sub
 
     Public Overrides Function Clone(ByRef TargetDSTDPrefixCollection As DCollectionBase, ByVal TargetClientID As Integer) As DItemBase
-        Dim NewBarredPrefix As DSTDPrefix
+        Dim NewSTDPrefix As DSTDPrefix
 
         ' Only ClientID and Prefix are set on the copy, which is created by the target
         ' collection.
-        NewBarredPrefix = CType(TargetDSTDPrefixCollection.CreateDItem(), DSTDPrefix)
-        NewBarredPrefix.ClientID = TargetClientID
-        NewBarredPrefix.Prefix = Me.Prefix
-        Return NewBarredPrefix
+        NewSTDPrefix = CType(TargetDSTDPrefixCollection.CreateDItem(), DSTDPrefix)
+        NewSTDPrefix.ClientID = TargetClientID
+        NewSTDPrefix.Prefix = Me.Prefix
+        Return NewSTDPrefix
     End Function
 
 End Class

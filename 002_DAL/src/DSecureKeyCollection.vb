@@ -68,7 +68,7 @@ Public Class DSecureKeyCollection
         Dim TempItemOfIDLength As DSecureKeyItem = Nothing
 
         For i = 0 To List.Count - 1
-            If CType(List.Item(i), Object).IDLength = IDLength Then
+            If List.Item(i).IDLength = IDLength Then
                 TempItemOfIDLength = CType(List.Item(i), DSecureKeyItem)
                 Exit For
             End If
@@ -91,9 +91,9 @@ Public Class DSecureKeyCollection
 
         For i = 0 To List.Count - 1
             'First entry of each IDLength must not start below the minimum start ID
-            If CType(List.Item(i), Object).IDLength = IDLength Then
-                If CType(List.Item(i), Object).StartID < StartIDMin Then
-                    CType(List.Item(i), Object).StartID = StartIDMin
+            If List.Item(i).IDLength = IDLength Then
+                If List.Item(i).StartID < StartIDMin Then
+                    List.Item(i).StartID = StartIDMin
                 End If
                 Exit For
             End If
@@ -102,7 +102,7 @@ Public Class DSecureKeyCollection
         Dim MaxItemOfIDLength As DSecureKeyItem = Nothing
 
         For i = 0 To List.Count - 1
-            If CType(List.Item(i), Object).IDLength = IDLength Then
+            If List.Item(i).IDLength = IDLength Then
                 MaxItemOfIDLength = CType(List.Item(i), DSecureKeyItem)
             End If
         Next i
@@ -115,23 +115,23 @@ Public Class DSecureKeyCollection
 
         'ensures consecutive items of same length always have different start IDs
         For i = 0 To List.Count - 2
-            If (CType(List.Item(i), Object).IDLength = IDLength) AndAlso _
-                           (CType(List.Item(i + 1), Object).IDLength = IDLength) Then
+            If (List.Item(i).IDLength = IDLength) AndAlso _
+                           (List.Item(i + 1).IDLength = IDLength) Then
 
                 ' With equal StartIDs the later item takes the earlier EndID. The pair becomes
                 ' identical, so the next loop deletes the later one.
-                If (CType(List.Item(i), Object).StartID = CType(List.Item(i + 1), Object).StartID) Then
+                If (List.Item(i).StartID = List.Item(i + 1).StartID) Then
                     'if duplicate startID, subsequent ID accommodates earlier ID
-                    CType(List.Item(i + 1), Object).EndID = CType(List.Item(i), Object).EndID
+                    List.Item(i + 1).EndID = List.Item(i).EndID
                 Else
                     '(i+1) ID does not overlap with ID
-                    If (CType(List.Item(i + 1), Object).StartID < (CType(List.Item(i), Object).EndID + 1)) Then
+                    If (List.Item(i + 1).StartID < (List.Item(i).EndID + 1)) Then
                         ' Overlap is removed by moving the later start past the earlier end,
                         ' e.g. 0-499 followed by 300-999 becomes 500-999. A range inside the
                         ' earlier one, such as 100-200, becomes 500-499, which IsValid rejects,
                         ' and the next range is compared with the earlier end.
-                        If (CType(List.Item(i + 1), Object).EndID < CType(List.Item(i), Object).EndID) Then CType(List.Item(i + 1), Object).EndID = CType(List.Item(i), Object).EndID
-                        CType(List.Item(i + 1), Object).StartID = CType(List.Item(i), Object).EndID + 1
+                        If (List.Item(i + 1).EndID < List.Item(i).EndID) Then List.Item(i + 1).EndID = List.Item(i).EndID
+                        List.Item(i + 1).StartID = List.Item(i).EndID + 1
                     End If
                 End If
             End If
@@ -140,13 +140,13 @@ Public Class DSecureKeyCollection
         ' Deletes only exact duplicates left by the step above. The list is rebuilt once at
         ' the end.
         For i = 0 To List.Count - 2
-            If CType(List.Item(i), Object).IDLength = IDLength Then
-                If CType(List.Item(i + 1), Object).IDLength = IDLength Then
+            If List.Item(i).IDLength = IDLength Then
+                If List.Item(i + 1).IDLength = IDLength Then
 
-                    If (CType(List.Item(i), Object).StartID = CType(List.Item(i + 1), Object).StartID) AndAlso _
-                                   (CType(List.Item(i), Object).EndID = CType(List.Item(i + 1), Object).EndID) Then
+                    If (List.Item(i).StartID = List.Item(i + 1).StartID) AndAlso _
+                                   (List.Item(i).EndID = List.Item(i + 1).EndID) Then
 
-                        CType(List.Item(i + 1), Object).Delete()
+                        List.Item(i + 1).Delete()
                         PopulateRequired = True
                     End If
                 End If
@@ -167,7 +167,7 @@ Public Class DSecureKeyCollection
         Dim TempItemOfIDLength As DSecureKeyItem = Nothing
 
         For i = 0 To List.Count - 1
-            If CType(List.Item(i), Object).IDLength = IDLength Then
+            If List.Item(i).IDLength = IDLength Then
                 TempItemOfIDLength = CType(List.Item(i), DSecureKeyItem)
                 Exit For
             End If
@@ -181,7 +181,7 @@ Public Class DSecureKeyCollection
         Dim MaxItemOfIDLength As DSecureKeyItem = Nothing
 
         For i = 0 To List.Count - 1
-            If CType(List.Item(i), Object).IDLength = IDLength Then
+            If List.Item(i).IDLength = IDLength Then
                 MaxItemOfIDLength = CType(List.Item(i), DSecureKeyItem)
             End If
         Next i
@@ -192,18 +192,16 @@ Public Class DSecureKeyCollection
 
         'ensures consecutive items of same length always have different start IDs
         For i = 0 To List.Count - 2
-            If (CType(List.Item(i), Object).IDLength = IDLength) AndAlso _
-               (CType(List.Item(i + 1), Object).IDLength = IDLength) Then
+            If (List.Item(i).IDLength = IDLength) AndAlso _
+               (List.Item(i + 1).IDLength = IDLength) Then
 
                 ' This also catches equal StartIDs, since a start equal to the previous start
                 ' is below the previous EndID + 1.
-                If (CType(List.Item(i + 1), Object).StartID < CType(List.Item(i), Object).EndID + 1) Then Return True
+                If (List.Item(i + 1).StartID < List.Item(i).EndID + 1) Then Return True
             End If
         Next i
 
-        Dim PopulateRequired As Boolean
-
-        Return PopulateRequired
+        Return False
     End Function
 
     ''' <summary>
@@ -239,18 +237,18 @@ Public Class DSecureKeyCollection
         Dim IDLengthCountDeleted As Integer
 
         For i = 0 To List.Count - 1
-            If CType(List.Item(i), Object).IDLength = IDLength Then IDLengthCount += 1
+            If List.Item(i).IDLength = IDLength Then IDLengthCount += 1
         Next i
 
-        Dim Item As DSecureKeyItem
+        Dim KeyItem As DSecureKeyItem
         Dim WasItemDeleted, PopulateRequired As Boolean
 
         For i = 0 To List.Count - 1
-            Item = CType(List.Item(i), DSecureKeyItem)
+            KeyItem = CType(List.Item(i), DSecureKeyItem)
 
-            If (Item.IDLength = IDLength) Then
-                If (Not (Item.IsValid())) Or _
-                                        (Item.IsRedundant_Key(Item.Key)) Then
+            If (KeyItem.IDLength = IDLength) Then
+                If (Not (KeyItem.IsValid())) Or _
+                                        (KeyItem.IsRedundant_Key(KeyItem.Key)) Then
                     ' Stops once count - 1 rows are gone, so at least one row of each present
                     ' length survives, even if it is invalid.
                     If (IDLengthCountDeleted = IDLengthCount - 1) Then
@@ -263,7 +261,7 @@ Public Class DSecureKeyCollection
 
                     'List in internal DList is populated only in method
                     'PopulateDList()
-                    Item.Delete()
+                    KeyItem.Delete()
                     IDLengthCountDeleted += 1
                     WasItemDeleted = True
                     PopulateRequired = True

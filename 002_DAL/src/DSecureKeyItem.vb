@@ -43,10 +43,10 @@ Public Class DSecureKeyItem 'Each row indicates keys for IDs of given IDLength
     '*                             CONSTRUCTORS                                         *
     '************************************************************************************
 
-    Public Sub New(ByRef AccessItem As DataRow)
+    Public Sub New(ByRef SecureKeyItem As DataRow)
         ' Each null column gets its default before any property reads it, because the getters
         ' use CInt.
-        MyBase.New(AccessItem)
+        MyBase.New(SecureKeyItem)
         If TypeOf m_dr("ClientID") Is DBNull Then Me.ClientID = DEFAULT_SITEID
         If TypeOf m_dr("IDLength") Is DBNull Then Me.IDLength = DEFAULT_IDLENGTH
         If TypeOf m_dr("StartID") Is DBNull Then Me.StartID = DEFAULT_STARTID
@@ -165,7 +165,7 @@ Public Class DSecureKeyItem 'Each row indicates keys for IDs of given IDLength
     Public Shared Function IsValid_Key(ByVal SecureKey As Integer) As Boolean
         ' KEY_NA is accepted, so a row with no key can still pass IsValid.
         If (SecureKey <> KEY_NA) Then
-            If ((SecureKey < 0) Or _
+            If ((SecureKey < KEY_MIN) Or _
                 (SecureKey > KEY_MAX)) Then _
             Return False
         End If

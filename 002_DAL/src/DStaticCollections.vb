@@ -122,8 +122,8 @@ End Class
 
 Public Class DTollFreePrefix : Inherits DPrefixItemBase
 
-    Public Sub New(ByRef BarredPrefix As DataRow)
-        MyBase.New(BarredPrefix)
+    Public Sub New(ByRef TollFreePrefix As DataRow)
+        MyBase.New(TollFreePrefix)
     End Sub
 
     Public Overrides Function Clone(ByRef TargetDTollFreePrefixCollection As DCollectionBase, ByVal TargetClientID As Integer) As DItemBase

@@ -1048,7 +1048,7 @@ Public Class DSystemSettings
         End Select
     End Function
 
-    Public Shared Function DiallingMethogToString(ByVal Value As Integer) As String
+    Public Shared Function DiallingMethodToString(ByVal Value As Integer) As String
         Select Case Value   'DIALLINGMETHOD_MIN To DIALLINGMETHOD_MAX
             Case 0
                 Return "Tone"

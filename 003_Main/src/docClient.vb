@@ -195,7 +195,7 @@ Public Class docClient
         MyBase.AddLine("PHONE SETTINGS")
         MyBase.AddLine("-")
         MyBase.AddLine(String.Format("Dialling Method:    {0}", _
-            DAL.DSystemSettings.DiallingMethogToString(m_data.SystemSettingsList(0).DiallingMethod)))
+            DAL.DSystemSettings.DiallingMethodToString(m_data.SystemSettingsList(0).DiallingMethod)))
         MyBase.AddLine(String.Format("Dial Tone Wait:     {0}", _
             DAL.DSystemSettings.DialToneWaitToString(m_data.SystemSettingsList(0).DialToneWait)))
         MyBase.AddLine(String.Format("DTMF Tone Length:   {0}", _

@@ -23,7 +23,7 @@ Partial Public Class frmConfig
         ' The entries must be added before SelectedIndex is set, and entry i stands for dialling
         ' method i.
         For index = 0 To 1
-            cboDiallingMethod.Items.Add(DSystemSettings.DiallingMethogToString(index))
+            cboDiallingMethod.Items.Add(DSystemSettings.DiallingMethodToString(index))
         Next
 
         ' Dialling method

@@ -236,7 +236,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
     Private Sub CreateDALSecureKey(ByVal SourceData As String, ByVal DLL As MemoryMap, ByVal Client As DAL.DClient, ByRef SecureKeyList As DAL.DSecureKeyCollection)
         Dim DLLData() As Byte                                                   ' Byte array to write string data to .DLL wrapper
         Dim secure_loop As Integer
-        Dim preset_loop As Integer
+        Dim byte_loop As Integer
 
         Dim secure_id_number As Integer
 
@@ -244,35 +244,27 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
         Dim stop_id As Integer
         Dim id As Integer
 
-        Dim k As String
-        Dim l As String
-        Dim m As String
-
         Dim reg_item As DAL.DSecureKeyItem
 
         Try
             ReDim DLLData(SourceData.Length - 1) ' s2k config/ORG file or updated config/ORG file
             ' Each character of SourceData carries one byte of the image. An empty string
             ' makes DLLData(0) throw, which ends in CreateDALClientException.
-            For preset_loop = 0 To SourceData.Length - 1
-                DLLData(preset_loop) = Asc(SourceData.Chars(preset_loop))
+            For byte_loop = 0 To SourceData.Length - 1
+                DLLData(byte_loop) = Asc(SourceData.Chars(byte_loop))
             Next
 
             ' Update local .DLL wrapper with series 2000 / saved network config
             MemoryMap.WriteSecureKeyMemoryMap(DLLData(0))
 
-            m = "SECURE_ID_NUMBER"
-            If MemoryMap.GetConstant(m, secure_id_number) Then                     ' how many reg ids to convert
+            If MemoryMap.GetConstant("SECURE_ID_NUMBER", secure_id_number) Then                     ' how many reg ids to convert
                 For secure_loop = 0 To secure_id_number - 1                        ' updating config/ORG file
                     ' Selects the secure key record that the following GetSecureKeyElement
                     ' calls read.
                     MemoryMap.ReadSecureKey(secure_loop)
-                    m = "StartId"
-                    If MemoryMap.GetSecureKeyElement(m, start_id) Then             ' StartId
-                        l = "StopId"
-                        If MemoryMap.GetSecureKeyElement(l, stop_id) Then          ' StopId
-                            k = "ID"
-                            If MemoryMap.GetSecureKeyElement(k, id) Then           ' Data
+                    If MemoryMap.GetSecureKeyElement("StartId", start_id) Then             ' StartId
+                        If MemoryMap.GetSecureKeyElement("StopId", stop_id) Then          ' StopId
+                            If MemoryMap.GetSecureKeyElement("ID", id) Then           ' Data
                                 reg_item = DirectCast(SecureKeyList.CreateDItem, DAL.DSecureKeyItem)
                                 reg_item.ClientID = Client.ID
                                 reg_item.IDLength = ParseIdLength(start_id)
@@ -334,10 +326,6 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
         Dim stop_id As Integer
         Dim type As Integer
 
-        Dim j As String
-        Dim k As String
-        Dim l As String
-
         Dim access_item As DAL.DAccessItemBase
 
         Try
@@ -351,18 +339,14 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             ' Update local .DLL wrapper with series 2000 / saved network config
             MemoryMap.WriteAccessMemoryMap(DLLData(0))
 
-            l = "ACCESS_NUMBER"
-            If MemoryMap.GetConstant(l, access_number) Then                    ' how many access entries to convert
+            If MemoryMap.GetConstant("ACCESS_NUMBER", access_number) Then                    ' how many access entries to convert
                 For access_loop = 0 To access_number - 1                       ' updating config/ORG file
                     ' Selects the access record that the following GetAccessElement calls
                     ' read.
                     MemoryMap.ReadAccess(access_loop)
-                    l = "StartId"
-                    If MemoryMap.GetAccessElement(l, start_id) Then                 ' StartId
-                        k = "StopId"
-                        If MemoryMap.GetAccessElement(k, stop_id) Then          ' StopId
-                            j = "Type"
-                            If MemoryMap.GetAccessElement(j, type) Then     ' Type
+                    If MemoryMap.GetAccessElement("StartId", start_id) Then                 ' StartId
+                        If MemoryMap.GetAccessElement("StopId", stop_id) Then          ' StopId
+                            If MemoryMap.GetAccessElement("Type", type) Then     ' Type
                                 access_item = DirectCast(AccessList.CreateDItem, DAL.DAccessItemBase)
                                 access_item.ClientID = Client.ID
                                 ' The digit length comes from the start id only and is applied
@@ -408,7 +392,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
     ' Deserialise the data in SourceData into m_client_list
     Private Sub CreateDALClient(ByVal SourceData As String, ByVal DLL As MemoryMap, ByVal Client As DAL.DClient)
         Dim chan_index As Integer
-        Dim pin_pos As Integer
+        Dim pabx_pos As Integer
         Dim chan_number As Integer
         Dim scan_table_element_number As Integer
         Dim preset_number As Integer
@@ -416,8 +400,8 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
         Dim preset_loop As Integer
 
         Dim DLLData() As Byte                                                   ' Byte array to write string data to .DLL wrapper
-        Dim lal As Byte
-        Dim lat As Byte
+        Dim ale_phone_access_level As Byte
+        Dim ale_txcvr_access_level As Byte
 
         ' channel data
         Dim channel_line As Integer
@@ -446,11 +430,6 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 
         Dim i As Integer
         Dim j As Integer
-        Dim k As String
-        Dim l As String
-        Dim m As String
-        Dim n As String
-        Dim o As String
 
 
         Dim remote_access_pin_bytes(3) As Byte
@@ -478,8 +457,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             ' Read the system pin elements
             MemoryMap.ReadSystemPins()
 
-            m = "RemoteAccessPin"
-            If MemoryMap.GetSystemPinsElement(m, remote_access_pin_bytes(0)) Then
+            If MemoryMap.GetSystemPinsElement("RemoteAccessPin", remote_access_pin_bytes(0)) Then
 
                 ' Keeps the leading run of digits and zeroes everything from the first
                 ' non-digit onward. For example "12A4" becomes "12". A PIN that starts with a
@@ -501,31 +479,27 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
                 Me.AddWarningToList("RemoteAccessPin")
             End If
 
-            m = "SelcallID1"
-            If MemoryMap.GetSystemPinsElement(m, selcall_id_bytes) Then              ' Data
+            If MemoryMap.GetSystemPinsElement("SelcallID1", selcall_id_bytes) Then              ' Data
                 ' Packed BCD is decoded to its decimal digits.
                 Client.SelcallID = PackedBcdToLong(selcall_id_bytes)
             Else
                 Me.AddWarningToList("SelcallID1")
             End If
 
-            m = "SelcallSixDigitID"
-            If MemoryMap.GetSystemPinsElement(m, selcall_six_digit_id_bytes) Then        ' Data
+            If MemoryMap.GetSystemPinsElement("SelcallSixDigitID", selcall_six_digit_id_bytes) Then        ' Data
                 Client.SixDigitID = PackedBcdToLong(selcall_six_digit_id_bytes)
             Else
                 Me.AddWarningToList("SelcallSixDigitID")
             End If
 
 
-            m = "ScramblerCode"
-            If MemoryMap.GetSystemPinsElement(m, scrambler_code_bytes) Then          ' Data
+            If MemoryMap.GetSystemPinsElement("ScramblerCode", scrambler_code_bytes) Then          ' Data
                 Client.ScramblerCode = PackedBcdToLong(scrambler_code_bytes)
             Else
                 Me.AddWarningToList("ScramblerCode")
             End If
 
-            m = "HoppingPrefix"
-            If MemoryMap.GetSystemPinsElement(m, hopping_code_bytes) Then        ' Data
+            If MemoryMap.GetSystemPinsElement("HoppingPrefix", hopping_code_bytes) Then        ' Data
                 Client.HoppingPrefix = PackedBcdToLong(hopping_code_bytes)
             Else
                 Me.AddWarningToList("HoppingPrefix")
@@ -561,171 +535,139 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 
 #Region " System Settings "
 
-            k = "LineOutLevelLocal"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).LineOutLevelLocal) Then
+            If Not MemoryMap.GetSystemSettingsElement("LineOutLevelLocal", Me.m_d_system_settings_list.Item(0).LineOutLevelLocal) Then
                 Me.AddWarningToList("LineOutLevelLocal")
             End If
 
-            k = "LineInLevelLocal"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).LineInLevelLocal) Then
+            If Not MemoryMap.GetSystemSettingsElement("LineInLevelLocal", Me.m_d_system_settings_list.Item(0).LineInLevelLocal) Then
                 Me.AddWarningToList("LineInLevelLocal")
             End If
 
-            k = "LineOutLevelAux"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).LineOutLevelAux) Then
+            If Not MemoryMap.GetSystemSettingsElement("LineOutLevelAux", Me.m_d_system_settings_list.Item(0).LineOutLevelAux) Then
                 Me.AddWarningToList("LineOutLevelAux")
             End If
 
-            k = "BacklightLevel"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).BacklightLevel) Then
+            If Not MemoryMap.GetSystemSettingsElement("BacklightLevel", Me.m_d_system_settings_list.Item(0).BacklightLevel) Then
                 Me.AddWarningToList("BacklightLevel")
             End If
 
-            k = "BacklightTimeout"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).BacklightTimeout) Then
+            If Not MemoryMap.GetSystemSettingsElement("BacklightTimeout", Me.m_d_system_settings_list.Item(0).BacklightTimeout) Then
                 Me.AddWarningToList("BacklightTimeout")
             End If
 
-            k = "ALEEnabled"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).ALEEnabled) Then
+            If Not MemoryMap.GetSystemSettingsElement("ALEEnabled", Me.m_d_system_settings_list.Item(0).ALEEnabled) Then
                 Me.AddWarningToList("ALEEnabled")
             End If
 
-            k = "RemoteConfiguration"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RemoteConfiguration) Then
+            If Not MemoryMap.GetSystemSettingsElement("RemoteConfiguration", Me.m_d_system_settings_list.Item(0).RemoteConfiguration) Then
                 Me.AddWarningToList("RemoteConfiguration")
             End If
 
-            k = "ScanDwell"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).ScanDwell) Then
+            If Not MemoryMap.GetSystemSettingsElement("ScanDwell", Me.m_d_system_settings_list.Item(0).ScanDwell) Then
                 Me.AddWarningToList("ScanDwell")
             End If
 
-            k = "ScanResumeTime"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).ScanResumeTime) Then
+            If Not MemoryMap.GetSystemSettingsElement("ScanResumeTime", Me.m_d_system_settings_list.Item(0).ScanResumeTime) Then
                 Me.AddWarningToList("ScanResumeTime")
             End If
 
-            k = "NoiseReductionLevel"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).NoiseReductionLevel) Then
+            If Not MemoryMap.GetSystemSettingsElement("NoiseReductionLevel", Me.m_d_system_settings_list.Item(0).NoiseReductionLevel) Then
                 Me.AddWarningToList("NoiseReductionLevel")
             End If
 
-            k = "DiallingMethod"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).DiallingMethod) Then
+            If Not MemoryMap.GetSystemSettingsElement("DiallingMethod", Me.m_d_system_settings_list.Item(0).DiallingMethod) Then
                 Me.AddWarningToList("DiallingMethod")
             End If
 
-            k = "DialToneWait"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).DialToneWait) Then
+            If Not MemoryMap.GetSystemSettingsElement("DialToneWait", Me.m_d_system_settings_list.Item(0).DialToneWait) Then
                 Me.AddWarningToList("DialToneWait")
             End If
 
-            k = "DTMFToneLength"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).DTMFToneLength) Then
+            If Not MemoryMap.GetSystemSettingsElement("DTMFToneLength", Me.m_d_system_settings_list.Item(0).DTMFToneLength) Then
                 Me.AddWarningToList("DTMFToneLength")
             End If
 
-            k = "WaitForAnswer"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).WaitForAnswer) Then
+            If Not MemoryMap.GetSystemSettingsElement("WaitForAnswer", Me.m_d_system_settings_list.Item(0).WaitForAnswer) Then
                 Me.AddWarningToList("WaitForAnswer")
             End If
 
-            k = "WaitForRing"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).WaitForRing) Then
+            If Not MemoryMap.GetSystemSettingsElement("WaitForRing", Me.m_d_system_settings_list.Item(0).WaitForRing) Then
                 Me.AddWarningToList("WaitForRing")
             End If
 
-            k = "LineReversal"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).LineReversal) Then
+            If Not MemoryMap.GetSystemSettingsElement("LineReversal", Me.m_d_system_settings_list.Item(0).LineReversal) Then
                 Me.AddWarningToList("LineReversal")
             End If
 
-            k = "RingTillAnswer"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingTillAnswer) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingTillAnswer", Me.m_d_system_settings_list.Item(0).RingTillAnswer) Then
                 Me.AddWarningToList("RingTillAnswer")
             End If
 
-            k = "RingTillHangup"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingTillHangup) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingTillHangup", Me.m_d_system_settings_list.Item(0).RingTillHangup) Then
                 Me.AddWarningToList("RingTillHangup")
             End If
 
-            k = "CallLength"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).CallLength) Then
+            If Not MemoryMap.GetSystemSettingsElement("CallLength", Me.m_d_system_settings_list.Item(0).CallLength) Then
                 Me.AddWarningToList("CallLength")
             End If
 
-            k = "PeriodicBeacon"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).PeriodicBeacon) Then
+            If Not MemoryMap.GetSystemSettingsElement("PeriodicBeacon", Me.m_d_system_settings_list.Item(0).PeriodicBeacon) Then
                 Me.AddWarningToList("PeriodicBeacon")
             End If
 
-            k = "AutoVox"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).AutoVox) Then
+            If Not MemoryMap.GetSystemSettingsElement("AutoVox", Me.m_d_system_settings_list.Item(0).AutoVox) Then
                 Me.AddWarningToList("AutoVox")
             End If
 
-            k = "VoxTimeout"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).VoxTimeout) Then
+            If Not MemoryMap.GetSystemSettingsElement("VoxTimeout", Me.m_d_system_settings_list.Item(0).VoxTimeout) Then
                 Me.AddWarningToList("VoxTimeout")
             End If
 
-            k = "VoxHang"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).VoxHangTime) Then
+            If Not MemoryMap.GetSystemSettingsElement("VoxHang", Me.m_d_system_settings_list.Item(0).VoxHangTime) Then
                 Me.AddWarningToList("VoxHang")
             End If
 
-            k = "VoxSensitivity"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).VoxSensitivity) Then
+            If Not MemoryMap.GetSystemSettingsElement("VoxSensitivity", Me.m_d_system_settings_list.Item(0).VoxSensitivity) Then
                 Me.AddWarningToList("VoxSensitivity")
             End If
 
-            k = "HangupCounts"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).HangupCounts) Then
+            If Not MemoryMap.GetSystemSettingsElement("HangupCounts", Me.m_d_system_settings_list.Item(0).HangupCounts) Then
                 Me.AddWarningToList("HangupCounts")
             End If
 
-            k = "TelcallNumberLength"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).TelcallNumberLength) Then
+            If Not MemoryMap.GetSystemSettingsElement("TelcallNumberLength", Me.m_d_system_settings_list.Item(0).TelcallNumberLength) Then
                 Me.AddWarningToList("TelcallNumberLength")
             End If
 
-            k = "Country"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).Country) Then
+            If Not MemoryMap.GetSystemSettingsElement("Country", Me.m_d_system_settings_list.Item(0).Country) Then
                 Me.AddWarningToList("Country")
             End If
 
-            k = "StartupScan"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).StartupScan) Then
+            If Not MemoryMap.GetSystemSettingsElement("StartupScan", Me.m_d_system_settings_list.Item(0).StartupScan) Then
                 Me.AddWarningToList("StartupScan")
             End If
 
-            k = "ScanMute"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).ScanMute) Then
+            If Not MemoryMap.GetSystemSettingsElement("ScanMute", Me.m_d_system_settings_list.Item(0).ScanMute) Then
                 Me.AddWarningToList("ScanMute")
             End If
 
-            k = "ChargingMethod"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).ChargingMethod) Then
+            If Not MemoryMap.GetSystemSettingsElement("ChargingMethod", Me.m_d_system_settings_list.Item(0).ChargingMethod) Then
                 Me.AddWarningToList("ChargingMethod")
             End If
 
-            k = "STDDigits"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).STDDigits) Then
+            If Not MemoryMap.GetSystemSettingsElement("STDDigits", Me.m_d_system_settings_list.Item(0).STDDigits) Then
                 Me.AddWarningToList("STDDigits")
             End If
 
 #End Region
 
 #Region " PABX "
-            k = "PABXPrefix"
-            If MemoryMap.GetSystemSettingsElement(k, system_settings_pabx_prefix_bytes(0)) Then
+            If MemoryMap.GetSystemSettingsElement("PABXPrefix", system_settings_pabx_prefix_bytes(0)) Then
                 ' Same truncation as the remote access PIN: the prefix keeps only its leading
                 ' digits, up to the 8-byte buffer.
-                For pin_pos = 0 To system_settings_pabx_prefix_bytes.Length - 1
-                    If Char.IsDigit(Chr(system_settings_pabx_prefix_bytes(pin_pos))) = False Then
-                        For j = pin_pos To system_settings_pabx_prefix_bytes.Length - 1
+                For pabx_pos = 0 To system_settings_pabx_prefix_bytes.Length - 1
+                    If Char.IsDigit(Chr(system_settings_pabx_prefix_bytes(pabx_pos))) = False Then
+                        For j = pabx_pos To system_settings_pabx_prefix_bytes.Length - 1
                             system_settings_pabx_prefix_bytes(j) = 0
                         Next
                         Exit For
@@ -744,16 +686,14 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 #End Region
 
 #Region " Prefixes "
-            m = "BARRED_PREFIX_NUMBER"
-            If MemoryMap.GetConstant(m, barred_number) Then
+            If MemoryMap.GetConstant("BARRED_PREFIX_NUMBER", barred_number) Then
                 For prefix_loop = 0 To barred_number - 1
 
                     ' A fresh zeroed buffer on each pass keeps bytes from the previous prefix
                     ' out of this one. A shorter prefix then still ends in a zero terminator.
                     ReDim current_barred_prefix_bytes(7)
 
-                    k = "BarredPrefixes"
-                    If MemoryMap.GetSystemSettingsArrayElement(k, prefix_loop, current_barred_prefix_bytes(0)) Then
+                    If MemoryMap.GetSystemSettingsArrayElement("BarredPrefixes", prefix_loop, current_barred_prefix_bytes(0)) Then
                         Dim Prefix As DAL.DBarredPrefix
                         Prefix = DirectCast(Me.m_d_barred_prefixes_list.CreateDItem, DAL.DBarredPrefix)
                         CType(Prefix, DAL.DPrefixItemBase).ClientID = Client.ID
@@ -771,13 +711,11 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
                 Throw New DLLConstantException("BARRED_PREFIX_NUMBER")
             End If
 
-            n = "TOLLFREE_PREFIX_NUMBER"
-            If MemoryMap.GetConstant(n, tollfree_number) Then
+            If MemoryMap.GetConstant("TOLLFREE_PREFIX_NUMBER", tollfree_number) Then
                 For prefix_loop = 0 To tollfree_number - 1
 
                     ReDim current_toll_free_prefix_bytes(7)
-                    n = "TollFreePrefixes"
-                    If MemoryMap.GetSystemSettingsArrayElement(n, prefix_loop, current_toll_free_prefix_bytes(0)) Then
+                    If MemoryMap.GetSystemSettingsArrayElement("TollFreePrefixes", prefix_loop, current_toll_free_prefix_bytes(0)) Then
                         Dim Prefix As DAL.DTollFreePrefix
                         Prefix = DirectCast(Me.m_d_toll_free_prefixes_list.CreateDItem, DAL.DTollFreePrefix)
                         CType(Prefix, DAL.DPrefixItemBase).ClientID = Client.ID
@@ -793,14 +731,12 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
                 Throw New DLLConstantException("TOLLFREE_PREFIX_NUMBER")
             End If
 
-            o = "STD_PREFIX_NUMBER"
-            If MemoryMap.GetConstant(o, std_number) Then
+            If MemoryMap.GetConstant("STD_PREFIX_NUMBER", std_number) Then
                 For prefix_loop = 0 To std_number - 1
 
                     ReDim current_std_prefix_bytes(7)
 
-                    l = "STDPrefixes"
-                    If MemoryMap.GetSystemSettingsArrayElement(l, prefix_loop, current_std_prefix_bytes(0)) Then
+                    If MemoryMap.GetSystemSettingsArrayElement("STDPrefixes", prefix_loop, current_std_prefix_bytes(0)) Then
                         Dim Prefix As DAL.DSTDPrefix
                         Prefix = DirectCast(Me.m_d_std_prefixes_list.CreateDItem, DAL.DSTDPrefix)
                         CType(Prefix, DAL.DPrefixItemBase).ClientID = Client.ID
@@ -818,18 +754,16 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 #End Region
 
 #Region " ALE "
-            k = "ALE_ID_NUMBER"
-            If MemoryMap.GetConstant(k, ale_access_number) Then
+            If MemoryMap.GetConstant("ALE_ID_NUMBER", ale_access_number) Then
                 ' Phone and transceiver ALE access levels both use ALE_ID_NUMBER as their slot
                 ' count. Each item's Slot is its index in the image.
                 For ale_loop = 0 To ale_access_number - 1
-                    l = "ALEPhoneAccessLevels"
-                    If MemoryMap.GetSystemSettingsArrayElement(l, ale_loop, lal) Then
+                    If MemoryMap.GetSystemSettingsArrayElement("ALEPhoneAccessLevels", ale_loop, ale_phone_access_level) Then
                         Dim reg_item As DAL.DALEAccessItemBase
                         reg_item = DirectCast(Me.m_d_ale_phone_access_list.CreateDItem, DAL.DALEAccessItemBase)
                         reg_item.ClientID = Client.ID
                         reg_item.Slot = ale_loop
-                        reg_item.AccessLevel = lal
+                        reg_item.AccessLevel = ale_phone_access_level
 
                         If Not reg_item.IsValid Then
                             reg_item.Delete()
@@ -842,16 +776,14 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
                 Throw New DLLConstantException("ALE_ID_NUMBER")
             End If
 
-            k = "ALE_ID_NUMBER"
-            If MemoryMap.GetConstant(k, ale_access_number) Then
+            If MemoryMap.GetConstant("ALE_ID_NUMBER", ale_access_number) Then
                 For ale_loop = 0 To ale_access_number - 1
-                    l = "ALETxcvrAccessLevels"
-                    If MemoryMap.GetSystemSettingsArrayElement(l, ale_loop, lat) Then
+                    If MemoryMap.GetSystemSettingsArrayElement("ALETxcvrAccessLevels", ale_loop, ale_txcvr_access_level) Then
                         Dim reg_item As DAL.DALEAccessItemBase
                         reg_item = DirectCast(Me.m_d_ale_txcvr_access_list.CreateDItem, DAL.DALEAccessItemBase)
                         reg_item.ClientID = Client.ID
                         reg_item.Slot = ale_loop
-                        reg_item.AccessLevel = lat
+                        reg_item.AccessLevel = ale_txcvr_access_level
 
                         If Not reg_item.IsValid Then
                             reg_item.Delete()
@@ -866,33 +798,27 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 
 #Region " AM Tone settings (BusyOn/Offtime, PagingRing1/2 On/Off Time) "
 
-            k = "BusyOnTime"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).BusyOnTime) Then
+            If Not MemoryMap.GetSystemSettingsElement("BusyOnTime", Me.m_d_system_settings_list.Item(0).BusyOnTime) Then
                 Me.AddWarningToList("BusyOnTime")
             End If
 
-            k = "BusyOffTime"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).BusyOffTime) Then
+            If Not MemoryMap.GetSystemSettingsElement("BusyOffTime", Me.m_d_system_settings_list.Item(0).BusyOffTime) Then
                 Me.AddWarningToList("BusyOffTime")
             End If
 
-            k = "RingOnTime1"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingOnTime1) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingOnTime1", Me.m_d_system_settings_list.Item(0).RingOnTime1) Then
                 Me.AddWarningToList("RingOnTime1")
             End If
 
-            k = "RingOffTime1"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingOffTime1) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingOffTime1", Me.m_d_system_settings_list.Item(0).RingOffTime1) Then
                 Me.AddWarningToList("RingOffTime1")
             End If
 
-            k = "RingOnTime2"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingOnTime2) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingOnTime2", Me.m_d_system_settings_list.Item(0).RingOnTime2) Then
                 Me.AddWarningToList("RingOnTime2")
             End If
 
-            k = "RingOffTime2"
-            If Not MemoryMap.GetSystemSettingsElement(k, Me.m_d_system_settings_list.Item(0).RingOffTime2) Then
+            If Not MemoryMap.GetSystemSettingsElement("RingOffTime2", Me.m_d_system_settings_list.Item(0).RingOffTime2) Then
                 Me.AddWarningToList("RingOffTime2")
             End If
 
@@ -907,8 +833,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             chan_hash = New Hashtable
 
             ' Channel
-            k = "CHANNEL_NUMBER"
-            If MemoryMap.GetConstant(k, chan_number) Then
+            If MemoryMap.GetConstant("CHANNEL_NUMBER", chan_number) Then
                 For chan_index = 0 To chan_number - 1
                     ' Read each channel
                     MemoryMap.ReadChannel(chan_index)
@@ -917,16 +842,14 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
 
                     helper_channel.ClientID = Client.ID
 
-                    k = "ChannelNumber"
-                    If MemoryMap.GetChannelElement(k, channel_line) Then ' Channel Number
+                    If MemoryMap.GetChannelElement("ChannelNumber", channel_line) Then ' Channel Number
                         ' Channel numbers are packed BCD, so &H0012 gives channel 12.
                         helper_channel.ChannelNumber = CInt(PackedBcdToLong(channel_line))
                     Else
                         Me.AddWarningToList("ChannelNumber")
                     End If
 
-                    k = "RXFrequency"
-                    If MemoryMap.GetChannelElement(k, channel_line) Then ' RX Frequency
+                    If MemoryMap.GetChannelElement("RXFrequency", channel_line) Then ' RX Frequency
                         ' Frequencies are up to eight BCD digits. For example &H12345678 gives
                         ' 12345678.
                         helper_channel.RXFrequency = PackedBcdToLong(channel_line)
@@ -934,30 +857,25 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
                         Me.AddWarningToList("RXFrequency")
                     End If
 
-                    k = "TXFrequency"
-                    If MemoryMap.GetChannelElement(k, channel_line) Then ' TX Frequency
+                    If MemoryMap.GetChannelElement("TXFrequency", channel_line) Then ' TX Frequency
                         helper_channel.TXFrequency = PackedBcdToLong(channel_line)
                     Else
                         Me.AddWarningToList("TXFrequency")
                     End If
 
-                    k = "Mode"
-                    If Not MemoryMap.GetChannelElement(k, helper_channel.Mode) Then ' Mode
+                    If Not MemoryMap.GetChannelElement("Mode", helper_channel.Mode) Then ' Mode
                         Me.AddWarningToList("Mode")
                     End If
 
-                    k = "SelcallType"
-                    If Not MemoryMap.GetChannelElement(k, helper_channel.SelcallType) Then ' SelcallType
+                    If Not MemoryMap.GetChannelElement("SelcallType", helper_channel.SelcallType) Then ' SelcallType
                         Me.AddWarningToList("SelcallType")
                     End If
 
-                    k = "PowerSelect"
-                    If Not MemoryMap.GetChannelElement(k, helper_channel.PowerSelect) Then ' PowerSelect
+                    If Not MemoryMap.GetChannelElement("PowerSelect", helper_channel.PowerSelect) Then ' PowerSelect
                         Me.AddWarningToList("PowerSelect")
                     End If
 
-                    k = "Antenna"
-                    If Not MemoryMap.GetChannelElement(k, helper_channel.Antenna) Then ' Antenna
+                    If Not MemoryMap.GetChannelElement("Antenna", helper_channel.Antenna) Then ' Antenna
                         Me.AddWarningToList("Antenna")
                     End If
 
@@ -983,8 +901,7 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             Me.m_d_channel_list.PopulateDList()
 
             ' Scan
-            k = "SCANTABLESLOTS"
-            If MemoryMap.GetConstant(k, scan_table_element_number) Then
+            If MemoryMap.GetConstant("SCANTABLESLOTS", scan_table_element_number) Then
                 ' Loads the scan table once. Each GetScanTableElement call then returns the
                 ' channel slot stored at that position.
                 MemoryMap.ReadScanTable()
@@ -1023,10 +940,8 @@ Public Class ClientWorker_Download : Inherits Series_2000_Controls.Worker
             End If
 
             ' PresetNumber
-            m = "PRESET_NUMBER"
-            If MemoryMap.GetConstant(m, preset_number) Then
-                n = "PRESET_NUMBER_BYTES"
-                If MemoryMap.GetConstant(n, preset_number_bytes) Then
+            If MemoryMap.GetConstant("PRESET_NUMBER", preset_number) Then
+                If MemoryMap.GetConstant("PRESET_NUMBER_BYTES", preset_number_bytes) Then
 
                     For preset_loop = 0 To preset_number - 1
                         ' Selects the preset record that GetPresetNumber reads next.

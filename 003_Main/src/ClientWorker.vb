@@ -8,7 +8,6 @@ Public Class ClientWorker_Disconnect
 	Private WithEvents m_com_transport As ModemTransport
 
 	Protected Const XON As Char = ChrW(17)
-	Protected Const XOFF As Char = ChrW(19)
 
 	Public Sub New(ByVal Title As String, ByRef COMTransport As ModemTransport)
 		MyBase.New(Title)
@@ -78,7 +77,6 @@ Public Class ClientWorker_Connect
 	Private WithEvents m_com_transport As ModemTransport
 
 	Protected Const XON As Char = ChrW(17)
-	Protected Const XOFF As Char = ChrW(19)
 
 	Private m_com_port As Integer
 	Private m_modem_initialisation_string As String
@@ -195,10 +193,7 @@ Public Class ClientWorker_Connect
 		Try
 			Me.CurrentTask = "Initialising..."
 			If m_com_transport.OpenPort(m_com_port) = False Then
-				Dim message1 As String = String.Format("COMPort Error on COM {0}", m_com_transport.COMPort)
-				Dim targets1() As String = New String() {"Please check that the port is not in use by another program", "Please check the physical connection"}
-
-				Me.SetTaskAsFailed(message1, targets1)
+				Me.SetTaskAsFailed(String.Format("COMPort Error on COM {0}", m_com_transport.COMPort), New String() {"Please check that the port is not in use by another program", "Please check the physical connection"})
 
 				Exit Sub
 			End If
@@ -423,8 +418,8 @@ Public Class ClientWorker_Delete
 		Dim channels(m_selected_clients.Count - 1) As DChannelCollection
 		Dim scan_table_elements(m_selected_clients.Count - 1) As DScanTableElementCollection
 		Dim preset_numbers(m_selected_clients.Count - 1) As DPresetNumberCollection
-		Dim direct_access(m_selected_clients.Count - 1) As DPhoneAccessCollection
-		Dim scan_access(m_selected_clients.Count - 1) As DTxcvrAccessCollection
+		Dim phone_access(m_selected_clients.Count - 1) As DPhoneAccessCollection
+		Dim txcvr_access(m_selected_clients.Count - 1) As DTxcvrAccessCollection
 		Dim secure_keys(m_selected_clients.Count - 1) As DSecureKeyCollection
 
 		Try
@@ -534,23 +529,23 @@ Public Class ClientWorker_Delete
 				Me.PercentComplete = 60
 				If Me.TaskCancelled = True Then Exit For
 
-				direct_access(i) = New DPhoneAccessCollection(m_client_list.ConnectionString, m_selected_clients(i).ID)
-				direct_access(i).Load()
+				phone_access(i) = New DPhoneAccessCollection(m_client_list.ConnectionString, m_selected_clients(i).ID)
+				phone_access(i).Load()
 
-				For j = 0 To direct_access(i).Count - 1
+				For j = 0 To phone_access(i).Count - 1
 					'' Purge the collection
-					direct_access(i)(j).Delete()
+					phone_access(i)(j).Delete()
 				Next
 
 				Me.PercentComplete = 65
 				If Me.TaskCancelled = True Then Exit For
 
-				scan_access(i) = New DTxcvrAccessCollection(m_client_list.ConnectionString, m_selected_clients(i).ID)
-				scan_access(i).Load()
+				txcvr_access(i) = New DTxcvrAccessCollection(m_client_list.ConnectionString, m_selected_clients(i).ID)
+				txcvr_access(i).Load()
 
-				For j = 0 To scan_access(i).Count - 1
+				For j = 0 To txcvr_access(i).Count - 1
 					'' Purge the collection
-					scan_access(i)(j).Delete()
+					txcvr_access(i)(j).Delete()
 				Next
 
 				Me.PercentComplete = 70
@@ -588,8 +583,8 @@ Public Class ClientWorker_Delete
 					channels(i).SaveChanges()
 					scan_table_elements(i).SaveChanges()
 					preset_numbers(i).SaveChanges()
-					direct_access(i).SaveChanges()
-					scan_access(i).SaveChanges()
+					phone_access(i).SaveChanges()
+					txcvr_access(i).SaveChanges()
 					secure_keys(i).SaveChanges()
 
 					' The client row is deleted only after all of its child collections are

@@ -200,11 +200,11 @@ Public Class ClientWorker_Add
             End If
             Me.PercentComplete = 52
             ' Preset entries are numbered 1 to 98, giving 98 rows.
-            For i As Integer = 1 To 98
-                Dim d_post_data As DPresetNumber = _
+            For i As Integer = DPresetNumber.ENTRY_MIN To DPresetNumber.ENTRY_MAX
+                Dim d_preset_number As DPresetNumber = _
                     CType(m_d_preset_number_list.CreateDItem(), DPresetNumber)
-                d_post_data.ClientID = m_d_client.ID
-                d_post_data.Entry = i
+                d_preset_number.ClientID = m_d_client.ID
+                d_preset_number.Entry = i
             Next
             Me.PercentComplete = 54
 
@@ -234,7 +234,7 @@ Public Class ClientWorker_Add
 
             ' ALE slots are numbered from 0, giving 100 rows, unlike the 1-based preset
             ' entries. Each access list gets the same number of slots.
-            For i As Integer = 0 To 99
+            For i As Integer = DALEAccessItemBase.SLOT_MIN To DALEAccessItemBase.SLOT_MAX
                 Dim d_ale_phone_access As DALEAccessItemBase = _
                     CType(m_d_ale_phone_access_list.CreateDItem(), DALEAccessItemBase)
                 d_ale_phone_access.ClientID = m_d_client.ID
@@ -242,7 +242,7 @@ Public Class ClientWorker_Add
             Next
             Me.PercentComplete = 58
 
-            For i As Integer = 0 To 99
+            For i As Integer = DALEAccessItemBase.SLOT_MIN To DALEAccessItemBase.SLOT_MAX
                 Dim d_ale_txcvr_access As DALEAccessItemBase = _
                     CType(m_d_ale_txcvr_access_list.CreateDItem(), DALEAccessItemBase)
                 d_ale_txcvr_access.ClientID = m_d_client.ID
@@ -345,48 +345,48 @@ Public Class ClientWorker_Add
             Me.PercentComplete = 70
             Me.CurrentTask = "Updating Group..."
             ' One failure message is shared by every save below.
-            Dim error_message_3 As String = String.Format("Cannot Update Group {0}", """" & m_group_path & """")
-            Dim suggested_action_3() As String = New String() {"Please make sure that the file is not read-only"}
+            Dim error_message As String = String.Format("Cannot Update Group {0}", """" & m_group_path & """")
+            Dim suggested_action() As String = New String() {"Please make sure that the file is not read-only"}
 
             'Update the changes
             update_changes = m_d_system_settings_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_preset_number_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_ale_phone_access_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_ale_txcvr_access_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_channel_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_phone_access_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_txcvr_access_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
             update_changes = m_d_secure_key_list.SaveChanges()
             If update_changes = DCollectionBase.UpdateEnum.UPDATE_FAILED Then
-                Me.SetTaskAsFailed(error_message_3, suggested_action_3)
+                Me.SetTaskAsFailed(error_message, suggested_action)
                 Exit Try
             End If
 

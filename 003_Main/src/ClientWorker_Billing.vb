@@ -135,7 +135,7 @@ Public Class ClientWorker_Billing
 
     Private Sub CreateBillingFile(ByVal SourceData As String, ByVal BillingEntries As Integer, ByVal DLL As MemoryMap)
         Dim dwTime As Integer
-        Dim bAccessIdLength As Integer
+        Dim dwCallerSelfId As Integer
         Dim chCallerSelfIdType As CallerSelfIdTypeEnum
         Dim dwCallPulses As Integer
         Dim dwDuration As Integer
@@ -281,15 +281,15 @@ Public Class ClientWorker_Billing
                     ' ALE 12, &HFF1234 gives four-digit 1234, and &H123456 gives six-digit 123456.
                     If (dwTime >> 8) = &HFFFFL Then
                         chCallerSelfIdType = CallerSelfIdTypeEnum.CALLERSELFIDTYPE_ALE
-                        bAccessIdLength = CInt(PackedBcdToLong(dwTime And &HFFL))
+                        dwCallerSelfId = CInt(PackedBcdToLong(dwTime And &HFFL))
 
                     ElseIf (dwTime >> 16) = &HFFL Then
                         chCallerSelfIdType = CallerSelfIdTypeEnum.CALLERSELFIDTYPE_4DIGIT
-                        bAccessIdLength = CInt(PackedBcdToLong(dwTime And &HFFFFL))
+                        dwCallerSelfId = CInt(PackedBcdToLong(dwTime And &HFFFFL))
 
                     Else
                         chCallerSelfIdType = CallerSelfIdTypeEnum.CALLERSELFIDTYPE_6DIGIT
-                        bAccessIdLength = CInt(PackedBcdToLong(dwTime And &HFFFFFFL))
+                        dwCallerSelfId = CInt(PackedBcdToLong(dwTime And &HFFFFFFL))
                     End If
                 Else
                     AddWarningToList("CallerSelfId")
@@ -319,24 +319,24 @@ Public Class ClientWorker_Billing
                 ' ============================
                 ' == Retrieve Phone Number ==
                 ' ============================
-                Dim bData2(15) As Byte
-                If MemoryMap.GetBillingEntryElement("PhoneNumber", bData2(0)) Then
+                Dim bPhoneNumberData(15) As Byte
+                If MemoryMap.GetBillingEntryElement("PhoneNumber", bPhoneNumberData(0)) Then
 
                     ' Everything from the first non-digit byte onward is zeroed. ByteArrayToString
                     ' then stops there, so "0123#5" becomes "0123".
-                    For i As Integer = 0 To bData2.Length - 1
-                        If Not Char.IsDigit(Chr(bData2(i))) Then
-                            For j As Integer = i To bData2.Length - 1
-                                bData2(j) = &H0
+                    For i As Integer = 0 To bPhoneNumberData.Length - 1
+                        If Not Char.IsDigit(Chr(bPhoneNumberData(i))) Then
+                            For j As Integer = i To bPhoneNumberData.Length - 1
+                                bPhoneNumberData(j) = &H0
                             Next
                             Exit For
                         End If
                     Next
 
-                    If bData2(0) = &H0 Then
+                    If bPhoneNumberData(0) = &H0 Then
                         chPhoneNumber = String.Empty
                     Else
-                        chPhoneNumber = ByteArrayToString(bData2)
+                        chPhoneNumber = ByteArrayToString(bPhoneNumberData)
                     End If
                 Else
                     AddWarningToList("PhoneNumber")
@@ -391,11 +391,11 @@ Public Class ClientWorker_Billing
                         Case CallerSelfIdTypeEnum.CALLERSELFIDTYPE_4DIGIT
                             ' The id is zero-padded to the width of its type. For example, 42
                             ' becomes "0042" for Selcall, "000042" for six-digit and "42" for ALE.
-                            bill = bill & String.Format("{0:D4}", bAccessIdLength)
+                            bill = bill & String.Format("{0:D4}", dwCallerSelfId)
                         Case CallerSelfIdTypeEnum.CALLERSELFIDTYPE_6DIGIT
-                            bill = bill & String.Format("{0:D6}", bAccessIdLength)
+                            bill = bill & String.Format("{0:D6}", dwCallerSelfId)
                         Case CallerSelfIdTypeEnum.CALLERSELFIDTYPE_ALE
-                            bill = bill & String.Format("{0:D2}", bAccessIdLength)
+                            bill = bill & String.Format("{0:D2}", dwCallerSelfId)
                     End Select
                 End If
                 bill = bill & """"

@@ -99,7 +99,6 @@ Public Class ClientWorker_Clone
     ''' earlier templates' copies and copies whose child rows were only partly copied.
     ''' </summary>
     Protected Overrides Sub Start()
-        Dim m_d_client_list_new As New ArrayList
 
         Dim d_old_client As DClient
         Dim d_client_list_old As ArrayList
@@ -139,7 +138,6 @@ Public Class ClientWorker_Clone
                     Dim d_client As DClient
                     ' Each pass adds one more copy of the same template to the target collection.
                     d_client = d_client_template.Clone(Me.m_d_client_list_target, 0)
-                    m_d_client_list_new.Add(d_client)
                 Next
 
                 ' update percent complete

@@ -2,7 +2,6 @@ Imports System.Threading
 
 Imports DAL
 Imports Comms
-Imports Tools
 
 ''' <summary>
 ''' Fills the radio's memory image from the client's records and sends it over the serial
@@ -51,8 +50,6 @@ Public Class ClientWorker_Upload
     Private m_d_phone_access_list As DPhoneAccessCollection
     Private m_d_txcvr_access_list As DTxcvrAccessCollection
     Private m_d_secure_key_list As DSecureKeyCollection
-
-    Dim m_data As String
 
     ' Bytes written to the port at a time during an upload.
     Private Const PACKET_SIZE As Integer = 64
@@ -340,7 +337,7 @@ Public Class ClientWorker_Upload
         Dim SystemSettingsPABXPrefix() As Byte
 
         Dim BarredPrefixesNumber As Integer
-        Dim BarredPrefixesSize As Integer
+        Dim ChannelSlots As Integer
         Dim BarredPrefixes() As Byte
 
         Dim TollFreePrefixesNumber As Integer
@@ -659,9 +656,8 @@ Public Class ClientWorker_Upload
 
             'Upload channel data
             DCHannel_Index = New Hashtable
-            ' BarredPrefixesSize holds the CHANNEL_NUMBER constant here.
-            If (MemoryMap.GetConstant("CHANNEL_NUMBER", BarredPrefixesSize)) = True Then
-                For ChannelNumber = 0 To BarredPrefixesSize - 1
+            If (MemoryMap.GetConstant("CHANNEL_NUMBER", ChannelSlots)) = True Then
+                For ChannelNumber = 0 To ChannelSlots - 1
                     If (ChannelNumber < m_d_channel_list.Count) Then
                         d_channel = m_d_channel_list.Item(ChannelNumber)
                         ' Maps each channel number to its slot for the scan table. A duplicate
@@ -867,15 +863,13 @@ Public Class ClientWorker_Upload
     ''' </summary>
     Private Function Start_UploadData(ByVal UploadData As Comms.ComTransport.UploadDataDelegate, ByVal Data As String, ByVal PacketSize As Integer) As Boolean
         Dim IntLoop As Integer
-        ' This local hides the inherited CurrentTask property, so assigning it does not change
-        ' the displayed task. It is only passed to SetTaskAsFailed.
-        Dim CurrentTask As String
+        Dim FailureMessage As String
         Dim TransportResult As TransportResultEnum
         Dim IntLoop2 As Integer
 
         Dim StringArray(1) As String
 
-        CurrentTask = String.Format("Communications Error on COM {0}", m_com_transport.COMPort)
+        FailureMessage = String.Format("Communications Error on COM {0}", m_com_transport.COMPort)
 
         StringArray(0) = "Please check that the port is not in use by another program"
         StringArray(1) = "Please check the physical connection"
@@ -915,7 +909,7 @@ Public Class ClientWorker_Upload
 
         ' The counter reaches 5 only when every attempt failed.
         If (IntLoop = 5) Then
-            SetTaskAsFailed(CurrentTask, StringArray)
+            SetTaskAsFailed(FailureMessage, StringArray)
             Return False
         End If
 
@@ -953,11 +947,7 @@ Public Class ClientWorker_Upload
 
         If (IntLoop = 5) Then
             If (FailAllIfCommsFails = True) Then
-                Dim CurrentTask As String
-
-                CurrentTask = String.Format("Communications Error on COM {0}", m_com_transport.COMPort)
-
-                SetTaskAsFailed(CurrentTask, New String() _
+                SetTaskAsFailed(String.Format("Communications Error on COM {0}", m_com_transport.COMPort), New String() _
                 {"Please check that the port is not in use by another program", _
                  "Please check the physical connection"})
             End If

@@ -1,10 +1,6 @@
 Option Strict On
 Option Explicit On
 
-Imports System.ComponentModel
-Imports System.ComponentModel.Design
-Imports System.Windows.Forms.Design
-
 Public Enum FailureEnum_AddClientWorker
 	FAILURE_TYPE_LOCAL
 	FAILURE_TYPE_OPEN_GROUP_WORKER

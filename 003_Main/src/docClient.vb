@@ -8,20 +8,16 @@ Public Class docClient
     'Constructors
     Public Sub New(ByVal GroupFilename As String, ByVal GroupPath As String, ByVal ClientConfig As frmConfigWorker_Open, ByVal PageSettings As System.Drawing.Printing.PageSettings)
         MyBase.New(GroupFilename, PageSettings)
-        Me.m_group_filename = GroupFilename
         Me.m_group_path = GroupPath
         Me.m_data = ClientConfig
         ' Taken once here, so every page title shows the same time.
         Me.m_datetime = Date.Now
-        Me.m_dll = New MemoryMap()
     End Sub
 
     'Member Variables...
     Private m_group_path As String = String.Empty
-    Private m_group_filename As String = String.Empty
     Private m_data As frmConfigWorker_Open
     Private m_datetime As Date
-    Private m_dll As MemoryMap
 
     ''' <summary>
     ''' Any nonzero value counts as true, so both 1 and -1 print "Enabled" and only 0 prints
@@ -100,9 +96,9 @@ Public Class docClient
         MyBase.AddLine(String.Format("Date Created:  {0}", m_data.Client.DateCreated))
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("CHANNELS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         ' The column widths in the format below must match this header: 7, 10, 10, 13, 12, 7
         ' and 13, with one space between columns.
         MyBase.AddLine(String.Format("Channel     RXFreq     TXFreq OperatingMode PowerSetting Antenna SelcallFormat"))
@@ -120,9 +116,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("SCAN TABLE")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         ' Only the first settings entry is reported. Every settings line below needs at least
         ' one entry in the list.
         MyBase.AddLine(String.Format("Scan Dwell:       {0}", _
@@ -147,9 +143,9 @@ Public Class docClient
         End If
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("STANDARD SETTINGS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(vbCrLf)
         MyBase.AddLine("DISPLAY OPTIONS")
         MyBase.AddLine(String.Format("Backlight Level:     {0}", _
@@ -191,9 +187,9 @@ Public Class docClient
             DAL.DSystemSettings.PeriodicBeaconToString(m_data.SystemSettingsList(0).PeriodicBeacon)))
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("PHONE SETTINGS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Dialling Method:    {0}", _
             DAL.DSystemSettings.DiallingMethodToString(m_data.SystemSettingsList(0).DiallingMethod)))
         MyBase.AddLine(String.Format("Dial Tone Wait:     {0}", _
@@ -222,9 +218,9 @@ Public Class docClient
             DAL.DSystemSettings.STDNumLengthToString(m_data.SystemSettingsList(0).STDDigits)))
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("PREFIXES")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         ' The same layout as the scan channels, with an indent of 11 spaces to match "Barred:
         ' ".
         If (m_data.BarredPrefixList.Count = 0) Then
@@ -259,9 +255,9 @@ Public Class docClient
         End If
         MyBase.AddLine(vbCrLf)
 
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("PRESET NUMBERS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Entry Phone Number"))
         For Each psn As DAL.DPresetNumber In m_data.PresetNumberList
             ' An empty number prints as "Empty". The entry is padded to two digits in a 5-wide
@@ -278,9 +274,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("CADENCE SETTINGS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         ' A tone value missing from the country table throws DLLConstantException with its
         ' name, and the whole report stops.
         With m_data.SystemSettingsList(0)
@@ -358,9 +354,9 @@ Public Class docClient
         End With
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("PHONE ACCESS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Start ID   End ID Access Level"))
         For Each pa As DAL.DPhoneAccessItem In m_data.PhoneAccessList
             ' The format is built for each item. D plus IDLength pads the IDs to that many
@@ -371,9 +367,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("TXCVR ACCESS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Start ID   End ID Access Level"))
         For Each ta As DAL.DTxcvrAccessItem In m_data.TxcvrAccessList
             MyBase.AddLine(String.Format("{0,8:D" & ta.IDLength & "} {1,8:D" & ta.IDLength & "} {2}", _
@@ -381,9 +377,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("SECURE KEYS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Start ID   End ID SecureCall ID"))
         For Each sk As DAL.DSecureKeyItem In m_data.SecureKeyList
             ' The key is padded to four digits in a 13-wide column, the width of the
@@ -393,9 +389,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("ALE PHONE ACCESS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Address ID Access Level"))
         For Each ale As DAL.DALEPhoneAccessItem In m_data.ALEPhoneAccessList
             ' The slot is padded to two digits in a 10-wide column, the width of the "Address
@@ -405,9 +401,9 @@ Public Class docClient
         Next
 
         MyBase.AddLine(vbCrLf)
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine("ALE TXCVR ACCESS")
-        MyBase.AddLine("-")
+        MyBase.AddLine(LINE_SEPARATOR)
         MyBase.AddLine(String.Format("Address ID Access Level"))
         For Each ale As DAL.DALETxcvrAccessItem In m_data.ALETxcvrAccessList
             MyBase.AddLine(String.Format("{0,10:D2} {1}", _

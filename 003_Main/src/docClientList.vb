@@ -1,6 +1,5 @@
 Imports System.Drawing.Printing
 Imports System.Text
-Imports Tools
 
 ''' <summary>
 ''' Print document listing every client in the group, one block of fields per client.
@@ -8,12 +7,10 @@ Imports Tools
 Public Class docClientList
     Inherits Tools.PrintDocument
     Private m_group_path As String = String.Empty
-    Private m_group_filename As String = String.Empty
     Private m_d_client_list As DAL.DClientCollection
     Private m_datetime As DateTime
     Public Sub New(ByVal GroupFilename As String, ByVal GroupPath As String, ByVal ClientList As DAL.DClientCollection, ByVal PageSettings As PageSettings)
         MyBase.New(GroupFilename, PageSettings)
-        Me.m_group_filename = GroupFilename
         m_group_path = GroupPath
         m_d_client_list = ClientList
         ' The time is captured once so every page title shows the same timestamp.
@@ -98,7 +95,7 @@ Public Class docClientList
 
 
             If i < m_d_client_list.Count - 1 Then
-                AddLine("-")
+                AddLine(LINE_SEPARATOR)
             End If
         Next
     End Sub

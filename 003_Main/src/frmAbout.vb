@@ -20,7 +20,7 @@ Public Class frmAbout
     End Sub
 
     Private Sub About_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.lblVersion.Text = "Version 2.4"
+        Me.lblVersion.Text = "Version " & ApplicationConstants.SOFTWARE_VERSION
         Me.txtMultiline.Text = SYMBOL_COPYWRITE & " Contoso Radio Systems 2007/2008" & vbCrLf
         Me.txtMultiline.Text &= "info@contoso-radio.example" & vbCrLf
         Return

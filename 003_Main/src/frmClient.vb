@@ -1,5 +1,4 @@
 Imports DAL
-Imports Tools
 
 Public Class frmClient
 
@@ -137,8 +136,6 @@ Public Class frmClient
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         Dim d_client_current As DClient
-        Dim strMessage As String = String.Format("Cannot Save Client {0} - The Database may be corrupt", """" & ClientName & """")
-        Dim strErrorTrace() As String = {"Please make sure that the file is not read-only"}
 
         'Update Clients
         If txtClientName.Enabled Then
@@ -317,9 +314,7 @@ Public Class frmClient
 
     Private m_d_client_list_selected As DClientCollection
     Private m_d_client_default As DClient
-    Private m_client_name As String
     Private m_task_cancelled As Boolean
-    Private m_task_failed As Boolean
 
 #End Region
 

@@ -122,7 +122,7 @@ Public Class frmConnect
                       Me.Close()
                   End Sub)
     End Sub
-    Private Sub frmProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConnect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The work runs off the form's thread so the dialog can show while it proceeds.
         Dim TaskThread As New Threading.Thread(AddressOf ActivateTask)
         TaskThread.Start()

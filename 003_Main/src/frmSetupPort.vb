@@ -1,4 +1,3 @@
-Imports Comms
 Imports Series_2000_Controls
 
 Public Class frmSetupPort

@@ -35,7 +35,7 @@ Public Class ChannelsDataGridColumn_Frequency
         ' Divides the stored value by 1000 and shows three decimals with group separators. For
         ' example 145500 gives "145.500" and 1234567 gives "1,234.567". The separators follow the
         ' current culture.
-        Dim sValue As String = String.Format("{0:#,###0.000}", CObj(oValue / 1000))
+        Dim sValue As String = String.Format("{0:#,###0.000}", oValue / 1000)
 
         Return sValue
     End Function

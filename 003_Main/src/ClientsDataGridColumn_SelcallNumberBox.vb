@@ -39,7 +39,7 @@ Public Class ClientsDataGridColumn_SelcallNumberBox
         Dim oValue As Object = MyBase.GetColumnValueAtRow(cm, RowNum)
         ' Pads with leading zeros to DataLength digits, for example 123 with length 6 gives
         ' "000123". The cell must hold an integral value, since there is no DBNull check.
-        Dim sValue As String = String.Format("{0:D" & m_data_length & "}", CObj(oValue))
+        Dim sValue As String = String.Format("{0:D" & m_data_length & "}", oValue)
 
         Return sValue
     End Function

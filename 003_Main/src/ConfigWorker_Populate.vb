@@ -9,7 +9,6 @@ Public Class ConfigWorker_Populate
     Inherits Series_2000_Controls.Worker
 
     'stores all data needed to populate the lists
-    Private m_connection As String
     ''' <summary>
     ''' The client is only read for its Name in the error message.
     ''' </summary>
@@ -47,7 +46,6 @@ Public Class ConfigWorker_Populate
                    ByVal SecureKeyList As DSecureKeyCollection)
         MyBase.New(Title)
 
-        Me.m_connection = ConnectionString
         Me.m_d_client = Client
         Me.m_d_system_settings_list = SystemSettingsCollection
         Me.m_d_barred_prefixes_list = BarredPrefixCollection

@@ -44,7 +44,7 @@ Public Class PresetNumbersDataGridColumn_Value
             ' left-aligned, whatever alignToRight the grid passes.
             Me.PaintText(g, bounds, "Empty", backBrush, foreBrush, True)
         Else
-            Me.PaintText(g, bounds, CStr(sValue), backBrush, foreBrush, False)
+            Me.PaintText(g, bounds, sValue, backBrush, foreBrush, False)
         End If
     End Sub
 

@@ -6,7 +6,7 @@ Public Class SecureKeyDataGridColumn_Key
     ''' <summary>
     ''' Number of digits the key is zero-padded to.
     ''' </summary>
-    Private m_data_length As Integer = 4
+    Private m_data_length As Integer = DAL.DSecureKeyItem.KEY_LENGTH
 
     Public Sub New()
         MyBase.New()
@@ -42,12 +42,12 @@ Public Class SecureKeyDataGridColumn_Key
         oValue = MyBase.GetColumnValueAtRow(cm, RowNum)
 
         ' A stored -1 means no key and is shown as "N/A" instead of a number.
-        If oValue = -1 Then
+        If oValue = DAL.DSecureKeyItem.KEY_NA Then
             sValue = "N/A"
         Else
             ' Pads with leading zeros to m_data_length digits, for example 42 gives "0042". Longer
             ' values are not cut. The D format needs an integral value.
-            sValue = String.Format("{0:D" & m_data_length & "}", CObj(oValue))
+            sValue = String.Format("{0:D" & m_data_length & "}", oValue)
         End If
 
         GetColumnValueAtRow = sValue

@@ -117,7 +117,7 @@ Public Class frmALEAccess
 		Me.DialogResult = DialogResult.OK
 	End Sub
 
-    Private Sub frmAccess_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmALEAccess_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' If any selected entry has a different slot, the slot box is cleared and disabled, and OK
         ' then skips both checking and writing slots, so mixed slots are kept.
         Slot() = IDAsString(m_d_access_default.Slot)

@@ -312,7 +312,7 @@ Public Class frmChannel
 
             If IsValid_ChannelNumber(Me.ChannelNumber) = False Then
                 ' The range in this message must match the limits set in frmChannel_Load.
-                DisplayError("Configuration Error", "Invalid Channel Number", String.Format("Please Select a Channel Number between {0} and {1}", 1, 50))
+                DisplayError("Configuration Error", "Invalid Channel Number", String.Format("Please Select a Channel Number between {0} and {1}", CHANNELNUMBER_MIN, CHANNELNUMBER_MAX))
                 numChannelNumber.Focus()
                 Return
             Else
@@ -494,9 +494,9 @@ Public Class frmChannel
     Private Sub frmChannel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Set Limits
-        numChannelNumber.Minimum = 1
+        numChannelNumber.Minimum = CHANNELNUMBER_MIN
         ' The limits are set before any value is loaded from the default channel.
-        numChannelNumber.Maximum = 50
+        numChannelNumber.Maximum = CHANNELNUMBER_MAX
         numRxFrequency.Minimum = 500
         numRxFrequency.Maximum = 30000
         numTxFrequency.Minimum = 1600

@@ -101,7 +101,6 @@ Partial Public Class frmConfig
             m_d_ale_phone_access_list.HasChanges() Or _
             m_d_ale_txcvr_access_list.HasChanges() Or _
             m_d_preset_number_list.HasChanges() Or _
-            m_d_preset_number_list.HasChanges() Or _
             m_d_phone_access_list.HasChanges() Or _
             m_d_txcvr_access_list.HasChanges() Or _
             m_d_secure_key_list.HasChanges()) Then
@@ -154,7 +153,7 @@ Partial Public Class frmConfig
     ''' Loads the DLL limits, fills every tab and reports what was changed on the way in. m_loading
     ''' stays True for the whole load.
     ''' </summary>
-    Private Sub frmClientConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConfig_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim l_errors As ConfigErrorCollection
         Dim l_optimisations As ConfigErrorCollection
         Dim l_optimisation_messages As String
@@ -166,9 +165,6 @@ Partial Public Class frmConfig
 
         ' Assumes the settings list holds at least one item; only the first is used.
         m_d_system_settings = m_d_system_settings_list.Item(0)
-
-        ' {Instantiate DLL interface}
-        m_dll = New MemoryMap()
 
         ' {Get the system constants}
         If (Not MemoryMap.GetConstant("CHANNEL_NUMBER", m_max_channels)) Then

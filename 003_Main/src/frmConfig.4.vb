@@ -338,8 +338,8 @@ Partial Public Class frmConfig
 
         ' The range is set before Value, because a TrackBar throws if Value falls outside
         ' Minimum..Maximum.
-        trkScanDwell.Minimum = 0
-        trkScanDwell.Maximum = 9
+        trkScanDwell.Minimum = DSystemSettings.SCANDWELL_MIN
+        trkScanDwell.Maximum = DSystemSettings.SCANDWELL_MAX
         If DSystemSettings.IsValid_ScanDwell( _
                 m_d_system_settings.ScanDwell) Then
             trkScanDwell.Value = m_d_system_settings.ScanDwell
@@ -347,7 +347,7 @@ Partial Public Class frmConfig
             ' An invalid stored value is replaced in the settings object itself, not just on
             ' screen, so the default is kept. An error naming the tab and field is collected
             ' for the caller instead of being shown here.
-            m_d_system_settings.ScanDwell = 0
+            m_d_system_settings.ScanDwell = DSystemSettings.DEFAULT_SCANDWELL
             trkScanDwell.Value = m_d_system_settings.ScanDwell
             config_errors.Add(New ConfigError( _
                 tabScanTable.Text + " Tab", _
@@ -355,13 +355,13 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_ScanDwellInfo()
 
-        trkScanResumeTime.Minimum = 0
-        trkScanResumeTime.Maximum = 8
+        trkScanResumeTime.Minimum = DSystemSettings.SCANRESUMETIME_MIN
+        trkScanResumeTime.Maximum = DSystemSettings.SCANRESUMETIME_MAX
         If DSystemSettings.IsValid_ScanResumeTime( _
                 m_d_system_settings.ScanResumeTime) Then
             trkScanResumeTime.Value = m_d_system_settings.ScanResumeTime
         Else
-            m_d_system_settings.ScanResumeTime = 0
+            m_d_system_settings.ScanResumeTime = DSystemSettings.DEFAULT_SCANRESUMETIME
             trkScanResumeTime.Value = m_d_system_settings.ScanResumeTime
             config_errors.Add(New ConfigError( _
                 tabScanTable.Text + " Tab", _
@@ -449,14 +449,14 @@ Partial Public Class frmConfig
         Dim config_errors As New ConfigErrorCollection
         Dim i As Integer
 
-        trkBacklightLevel.Minimum = 0
-        trkBacklightLevel.Maximum = 2
+        trkBacklightLevel.Minimum = DSystemSettings.BACKLIGHTLEVEL_MIN
+        trkBacklightLevel.Maximum = DSystemSettings.BACKLIGHTLEVEL_MAX
         If DSystemSettings.IsValid_BacklightLevel( _
                 m_d_system_settings.BacklightLevel) Then
             trkBacklightLevel.Value = m_d_system_settings.BacklightLevel
         Else
             ' The fallback is the top of the 0..2 range.
-            m_d_system_settings.BacklightLevel = 2
+            m_d_system_settings.BacklightLevel = DSystemSettings.DEFAULT_BACKLIGHTLEVEL
             trkBacklightLevel.Value = m_d_system_settings.BacklightLevel
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -464,14 +464,14 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_BacklightLevelInfo()
 
-        trkBacklightTimeout.Minimum = 0
-        trkBacklightTimeout.Maximum = 3
+        trkBacklightTimeout.Minimum = DSystemSettings.BACKLIGHTTIMEOUT_MIN
+        trkBacklightTimeout.Maximum = DSystemSettings.BACKLIGHTTIMEOUT_MAX
         If DSystemSettings.IsValid_BacklightTimeout( _
                 m_d_system_settings.BacklightTimeout) Then
             trkBacklightTimeout.Value = m_d_system_settings.BacklightTimeout
         Else
             ' The fallback is the top of the 0..3 range.
-            m_d_system_settings.BacklightTimeout = 3
+            m_d_system_settings.BacklightTimeout = DSystemSettings.DEFAULT_BACKLIGHTTIMEOUT
             trkBacklightTimeout.Value = m_d_system_settings.BacklightTimeout
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -488,18 +488,18 @@ Partial Public Class frmConfig
         ' The NumericUpDown accepts only 1..10. A stored value outside that range that still
         ' passes validation means "timeout off".
         numVOXTimeout.Minimum = 1
-        numVOXTimeout.Maximum = 10
+        numVOXTimeout.Maximum = DSystemSettings.VOXTIMEOUT_MAX
         If Not DSystemSettings.IsValid_VOXTimeout( _
                 m_d_system_settings.VoxTimeout) Then
             ' The fallback of 2 lies inside 1..10, so an invalid value ends up with the
             ' timeout enabled at 2.
-            m_d_system_settings.VoxTimeout = 2
+            m_d_system_settings.VoxTimeout = DSystemSettings.DEFAULT_VOXTIMEOUT
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
                 "Invalid " + grpVOXTimeout.Text, Nothing))
         End If
         Select Case m_d_system_settings.VoxTimeout
-            Case 1 To 10
+            Case 1 To DSystemSettings.VOXTIMEOUT_MAX
                 chkVOXTImeoutEnabled.Checked = True
                 numVOXTimeout.Enabled = True
                 numVOXTimeout.Value = m_d_system_settings.VoxTimeout
@@ -512,13 +512,13 @@ Partial Public Class frmConfig
         End Select
         GUIUpdate_VOXTimeoutInfo()
 
-        trkVOXHangTime.Minimum = 0
-        trkVOXHangTime.Maximum = 7
+        trkVOXHangTime.Minimum = DSystemSettings.VOXHANGTIME_MIN
+        trkVOXHangTime.Maximum = DSystemSettings.VOXHANGTIME_MAX
         If DSystemSettings.IsValid_VOXHangTime( _
                 m_d_system_settings.VoxHangTime) Then
             trkVOXHangTime.Value = m_d_system_settings.VoxHangTime
         Else
-            m_d_system_settings.VoxHangTime = 2
+            m_d_system_settings.VoxHangTime = DSystemSettings.DEFAULT_VOXHANGTIME
             trkVOXHangTime.Value = m_d_system_settings.VoxHangTime
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -526,13 +526,13 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_VOXHangTimeInfo()
 
-        trkVOXSensitivity.Minimum = 0
-        trkVOXSensitivity.Maximum = 2
+        trkVOXSensitivity.Minimum = DSystemSettings.VOXSENSITIVITY_MIN
+        trkVOXSensitivity.Maximum = DSystemSettings.VOXSENSITIVITY_MAX
         If DSystemSettings.IsValid_VOXSensitivity( _
                 m_d_system_settings.VoxSensitivity) Then
             trkVOXSensitivity.Value = m_d_system_settings.VoxSensitivity
         Else
-            m_d_system_settings.VoxSensitivity = 0
+            m_d_system_settings.VoxSensitivity = DSystemSettings.DEFAULT_VOXSENSITIVITY
             trkVOXSensitivity.Value = m_d_system_settings.VoxSensitivity
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -540,13 +540,13 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_VOXSensitivityInfo()
 
-        trkChargingMethod.Minimum = 0
-        trkChargingMethod.Maximum = 3
+        trkChargingMethod.Minimum = DSystemSettings.CHARGINGMETHOD_MIN
+        trkChargingMethod.Maximum = DSystemSettings.CHARGINGMETHOD_MAX
         If DSystemSettings.IsValid_ChargingMethod( _
                 m_d_system_settings.ChargingMethod) Then
             trkChargingMethod.Value = m_d_system_settings.ChargingMethod
         Else
-            m_d_system_settings.ChargingMethod = 0
+            m_d_system_settings.ChargingMethod = DSystemSettings.DEFAULT_CHARGINGMETHOD
             trkChargingMethod.Value = m_d_system_settings.ChargingMethod
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -562,7 +562,7 @@ Partial Public Class frmConfig
 
         ' These items must be in place before the validity check below, because that check is
         ' bounded by the item count. With these two items, only 0 and 1 are valid.
-        For i = 0 To 1
+        For i = DSystemSettings.RXTXCONFIG_MIN To DSystemSettings.RXTXCONFIG_MAX
             cboRxTxConfig.Items.Add(DSystemSettings.RxTxConfigToString(i))
         Next
         If Me.IsValid_RemoteConfiguration( _
@@ -570,20 +570,20 @@ Partial Public Class frmConfig
             cboRxTxConfig.SelectedIndex = m_d_system_settings.RemoteConfiguration
         Else
             ' Falls back to the first combo entry.
-            m_d_system_settings.RemoteConfiguration = 0
+            m_d_system_settings.RemoteConfiguration = DSystemSettings.DEFAULT_REMOTECONFIGURATION
             cboRxTxConfig.SelectedIndex = m_d_system_settings.RemoteConfiguration
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
                 "Invalid " + lblRxTxConfig.Text, Nothing))
         End If
 
-        trkLocalLineOutLevel.Minimum = 0
-        trkLocalLineOutLevel.Maximum = 5
+        trkLocalLineOutLevel.Minimum = DSystemSettings.LOCALLINEOUTLEVEL_MIN
+        trkLocalLineOutLevel.Maximum = DSystemSettings.LOCALLINEOUTLEVEL_MAX
         If DSystemSettings.IsValid_LocalLineOutLevel( _
                 m_d_system_settings.LineOutLevelLocal) Then
             trkLocalLineOutLevel.Value = m_d_system_settings.LineOutLevelLocal
         Else
-            m_d_system_settings.LineOutLevelLocal = 2
+            m_d_system_settings.LineOutLevelLocal = DSystemSettings.DEFAULT_LINEOUTLEVELLOCAL
             trkLocalLineOutLevel.Value = m_d_system_settings.LineOutLevelLocal
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -591,14 +591,14 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_LocalLineOutLevelInfo()
 
-        trkLocalLineInLevel.Minimum = 0
-        trkLocalLineInLevel.Maximum = 4
+        trkLocalLineInLevel.Minimum = DSystemSettings.LOCALLINEINLEVEL_MIN
+        trkLocalLineInLevel.Maximum = DSystemSettings.LOCALLINEINLEVEL_MAX
         If DSystemSettings.IsValid_LocalLineInLevel( _
                 m_d_system_settings.LineInLevelLocal) Then
             trkLocalLineInLevel.Value = m_d_system_settings.LineInLevelLocal
         Else
             ' The fallback is the top of the 0..4 range.
-            m_d_system_settings.LineInLevelLocal = 4
+            m_d_system_settings.LineInLevelLocal = DSystemSettings.DEFAULT_LINEINLEVELLOCAL
             trkLocalLineInLevel.Value = m_d_system_settings.LineInLevelLocal
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
@@ -606,8 +606,8 @@ Partial Public Class frmConfig
         End If
         GUIUpdate_LocalLineInLevelInfo()
 
-        trkAuxLineOutLevel.Minimum = 0
-        trkAuxLineOutLevel.Maximum = 5
+        trkAuxLineOutLevel.Minimum = DSystemSettings.AUXLINEOUTLEVEL_MIN
+        trkAuxLineOutLevel.Maximum = DSystemSettings.AUXLINEOUTLEVEL_MAX
         If DSystemSettings.IsValid_AuxLineOutLevel( _
                 m_d_system_settings.LineOutLevelAux) Then
             trkAuxLineOutLevel.Value = m_d_system_settings.LineOutLevelAux
@@ -622,7 +622,7 @@ Partial Public Class frmConfig
 
         If Not DSystemSettings.IsValid_NoiseReductionLevel( _
                 m_d_system_settings.NoiseReductionLevel) Then
-            m_d_system_settings.NoiseReductionLevel = 0
+            m_d_system_settings.NoiseReductionLevel = DSystemSettings.DEFAULT_NOISEREDUCTIONLEVEL
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
                 "Invalid " + grpNoiseReduction.Text, Nothing))
@@ -641,18 +641,18 @@ Partial Public Class frmConfig
         ' Values from 1 to 60 are beacon intervals. Anything else shows the beacon as
         ' disabled.
         numPeriodicBeacon.Minimum = 1
-        numPeriodicBeacon.Maximum = 60
+        numPeriodicBeacon.Maximum = DSystemSettings.PERIODICBEACON_MAX
         If Not DSystemSettings.IsValid_PeriodicBeacon( _
                 m_d_system_settings.PeriodicBeacon) Then
             ' Unlike the VOX timeout, this fallback of 0 lies outside 1..60, so an invalid
             ' value turns the beacon off.
-            m_d_system_settings.PeriodicBeacon = 0
+            m_d_system_settings.PeriodicBeacon = DSystemSettings.DEFAULT_PERIODICBEACON
             config_errors.Add(New ConfigError( _
                 tabStandardSettings.Text + " Tab", _
                 "Invalid " + grpPeriodicBeacon.Text, Nothing))
         End If
         Select Case m_d_system_settings.PeriodicBeacon
-            Case 1 To 60
+            Case 1 To DSystemSettings.PERIODICBEACON_MAX
                 chkPeriodicBeaconEnabled.Checked = True
                 numPeriodicBeacon.Enabled = True
                 numPeriodicBeacon.Value = m_d_system_settings.PeriodicBeacon

@@ -1,5 +1,4 @@
 Imports Series_2000_Controls
-Imports Tools.Errors
 Imports Tools
 Imports DAL
 Imports Comms
@@ -22,7 +21,7 @@ Partial Public Class frmConfig
         Dim index As Integer
         ' The entries must be added before SelectedIndex is set, and entry i stands for dialling
         ' method i.
-        For index = 0 To 1
+        For index = DSystemSettings.DIALLINGMETHOD_MIN To DSystemSettings.DIALLINGMETHOD_MAX
             cboDiallingMethod.Items.Add(DSystemSettings.DiallingMethodToString(index))
         Next
 
@@ -33,7 +32,7 @@ Partial Public Class frmConfig
             cboDiallingMethod.SelectedIndex = m_d_system_settings.DiallingMethod
         Else
             ' No default value, so choose first one
-            m_d_system_settings.DiallingMethod = 0
+            m_d_system_settings.DiallingMethod = DSystemSettings.DEFAULT_DIALLINGMETHOD
             cboDiallingMethod.SelectedIndex = m_d_system_settings.DiallingMethod
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblDiallingMethod.Text, Nothing))
@@ -44,17 +43,17 @@ Partial Public Class frmConfig
         ' Minimum and Maximum are set before Value because a NumericUpDown throws
         ' ArgumentOutOfRangeException for a value outside its range. Every trackbar and numeric
         ' box below follows the same order for the same reason.
-        numDialToneWait.Maximum = 10
+        numDialToneWait.Maximum = DSystemSettings.DIALTONEWAIT_MAX
         If Not DSystemSettings.IsValid_DialToneWait(m_d_system_settings.DialToneWait) Then
             ' Entry not found, so reset manually
-            m_d_system_settings.DialToneWait = 0
+            m_d_system_settings.DialToneWait = DSystemSettings.DEFAULT_DIALTONEWAIT
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & grpDialToneWait.Text, Nothing))
         End If
         ' 0 stands for disabled. Any value outside 1 to 10, including the 0 written by the reset
         ' above, unchecks the box and greys out the number.
         Select Case m_d_system_settings.DialToneWait
-            Case 1 To 10
+            Case 1 To DSystemSettings.DIALTONEWAIT_MAX
                 chkDialToneWaitEnabled.Checked = True
                 numDialToneWait.Enabled = True
                 numDialToneWait.Value = m_d_system_settings.DialToneWait
@@ -67,8 +66,8 @@ Partial Public Class frmConfig
         GUIUpdate_DialToneWaitInfo()
 
         ' DTMF Dial Tone Length
-        trkDTMFToneLength.Minimum = 0
-        trkDTMFToneLength.Maximum = 3
+        trkDTMFToneLength.Minimum = DSystemSettings.DTMFTONELENGTH_MIN
+        trkDTMFToneLength.Maximum = DSystemSettings.DTMFTONELENGTH_MAX
         ' A value accepted by IsValid_DTMFToneLength must also lie within 0 to 3, or setting Value
         ' throws. The reset value 0 is inside that range.
         If DSystemSettings.IsValid_DTMFToneLength(m_d_system_settings.DTMFToneLength) Then
@@ -76,7 +75,7 @@ Partial Public Class frmConfig
             trkDTMFToneLength.Value = m_d_system_settings.DTMFToneLength
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.DTMFToneLength = 0
+            m_d_system_settings.DTMFToneLength = DSystemSettings.DEFAULT_DTMFTONELENGTH
             trkDTMFToneLength.Value = m_d_system_settings.DTMFToneLength
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblDTMFToneLength.Text, Nothing))
@@ -84,15 +83,15 @@ Partial Public Class frmConfig
         GUIUpdate_DTMFToneLengthInfo()
 
         ' Wait For Answer
-        trkWaitForAnswer.Minimum = 0
-        trkWaitForAnswer.Maximum = 5
+        trkWaitForAnswer.Minimum = DSystemSettings.WAITFORANSWER_MIN
+        trkWaitForAnswer.Maximum = DSystemSettings.WAITFORANSWER_MAX
         ' The reset value 4 lies within the trackbar range of 0 to 5.
         If DSystemSettings.IsValid_WaitForAnswer(m_d_system_settings.WaitForAnswer) Then
             ' Entry found
             trkWaitForAnswer.Value = m_d_system_settings.WaitForAnswer
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.WaitForAnswer = 4
+            m_d_system_settings.WaitForAnswer = DSystemSettings.DEFAULT_WAITFORANSWER
             trkWaitForAnswer.Value = m_d_system_settings.WaitForAnswer
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblWaitForAnswer.Text, Nothing))
@@ -100,15 +99,15 @@ Partial Public Class frmConfig
         GUIUpdate_WaitForAnswerInfo()
 
         ' Wait For Ring
-        trkWaitForRing.Minimum = 0
-        trkWaitForRing.Maximum = 5
+        trkWaitForRing.Minimum = DSystemSettings.WAITFORRING_MIN
+        trkWaitForRing.Maximum = DSystemSettings.WAITFORRING_MAX
         ' The reset value 3 lies within the trackbar range of 0 to 5.
         If DSystemSettings.IsValid_WaitForRing(m_d_system_settings.WaitForRing) Then
             ' Entry found
             trkWaitForRing.Value = m_d_system_settings.WaitForRing
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.WaitForRing = 3
+            m_d_system_settings.WaitForRing = DSystemSettings.DEFAULT_WAITFORRING
             trkWaitForRing.Value = m_d_system_settings.WaitForRing
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblWaitForRing.Text, Nothing))
@@ -139,15 +138,15 @@ Partial Public Class frmConfig
         GUIUpdate_RingTillAnswerInfo()
 
         ' Ring Till Hang-up
-        trkRingTillHangup.Minimum = 0
-        trkRingTillHangup.Maximum = 10
+        trkRingTillHangup.Minimum = DSystemSettings.RINGTILLHANGUP_MIN
+        trkRingTillHangup.Maximum = DSystemSettings.RINGTILLHANGUP_MAX
         ' The reset value 0 lies within the trackbar range of 0 to 10.
         If DSystemSettings.IsValid_RingTillHangup(m_d_system_settings.RingTillHangup) Then
             ' Entry found
             trkRingTillHangup.Value = m_d_system_settings.RingTillHangup
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.RingTillHangup = 0
+            m_d_system_settings.RingTillHangup = DSystemSettings.DEFAULT_RINGTILLHANGUP
             trkRingTillHangup.Value = m_d_system_settings.RingTillHangup
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblRingTillHangup.Text, Nothing))
@@ -156,17 +155,17 @@ Partial Public Class frmConfig
 
         ' Call Length box
         numCallLength.Minimum = 1
-        numCallLength.Maximum = 60
+        numCallLength.Maximum = DSystemSettings.CALLLENGTH_MAX
         If Not DSystemSettings.IsValid_CallLength(m_d_system_settings.CallLength) Then
             ' Entry invalid, so reset manually
-            m_d_system_settings.CallLength = 0
+            m_d_system_settings.CallLength = DSystemSettings.DEFAULT_CALLLENGTH
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & grpCallLength.Text, Nothing))
         End If
         ' 0 means the call length is not limited. Values outside 1 to 60, including the reset 0,
         ' uncheck the box.
         Select Case m_d_system_settings.CallLength
-            Case 1 To 60
+            Case 1 To DSystemSettings.CALLLENGTH_MAX
                 chkCallLengthLimited.Checked = True
                 numCallLength.Enabled = True
                 numCallLength.Value = m_d_system_settings.CallLength
@@ -179,15 +178,15 @@ Partial Public Class frmConfig
         GUIUpdate_CallLengthInfo()
 
         ' Hangup Counts
-        trkHangupCounts.Minimum = 0
-        trkHangupCounts.Maximum = 8
+        trkHangupCounts.Minimum = DSystemSettings.HANGUPCOUNTS_MIN
+        trkHangupCounts.Maximum = DSystemSettings.HANGUPCOUNTS_MAX
         ' The reset value 4 lies within the trackbar range of 0 to 8.
         If DSystemSettings.IsValid_HangupCounts(m_d_system_settings.HangupCounts) Then
             ' Entry found
             trkHangupCounts.Value = m_d_system_settings.HangupCounts
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.HangupCounts = 4
+            m_d_system_settings.HangupCounts = DSystemSettings.DEFAULT_HANGUPCOUNTS
             trkHangupCounts.Value = m_d_system_settings.HangupCounts
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblHangupCounts.Text, Nothing))
@@ -198,15 +197,15 @@ Partial Public Class frmConfig
         txtPABXPrefix.Text = m_d_system_settings.PABXPrefix
 
         ' Telcall Number length
-        trkTelcallNumLength.Minimum = 0
-        trkTelcallNumLength.Maximum = 4
+        trkTelcallNumLength.Minimum = DSystemSettings.TELCALLNUMLENGTH_MIN
+        trkTelcallNumLength.Maximum = DSystemSettings.TELCALLNUMLENGTH_MAX
         ' The reset value 2 lies within the trackbar range of 0 to 4.
         If DSystemSettings.IsValid_TelcallNumLength(m_d_system_settings.TelcallNumberLength) Then
             ' Entry found
             trkTelcallNumLength.Value = m_d_system_settings.TelcallNumberLength
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.TelcallNumberLength = 2
+            m_d_system_settings.TelcallNumberLength = DSystemSettings.DEFAULT_TELCALLNUMBERLENGTH
             trkTelcallNumLength.Value = m_d_system_settings.TelcallNumberLength
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblTelcallNumLength.Text, Nothing))
@@ -214,15 +213,15 @@ Partial Public Class frmConfig
         GUIUpdate_TelcallNumLengthInfo()
 
         ' STD Num Length trackbar
-        trkSTDNumLength.Minimum = 0
-        trkSTDNumLength.Maximum = 3
+        trkSTDNumLength.Minimum = DSystemSettings.STDDIGITS_MIN
+        trkSTDNumLength.Maximum = DSystemSettings.STDDIGITS_MAX
         ' The reset value 2 lies within the trackbar range of 0 to 3.
         If DSystemSettings.IsValid_STDNumLength(m_d_system_settings.STDDigits) Then
             ' Entry found
             trkSTDNumLength.Value = m_d_system_settings.STDDigits
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.STDDigits = 2
+            m_d_system_settings.STDDigits = DSystemSettings.DEFAULT_STDDIGITS
             trkSTDNumLength.Value = m_d_system_settings.STDDigits
             l_error_list.Add(New ConfigError(tabPhoneSettings.Text & " Tab", _
              "Invalid " & lblSTDNumLength.Text, Nothing))
@@ -368,7 +367,6 @@ Partial Public Class frmConfig
         Dim l_err_list As New ConfigErrorCollection
 
         ' Check for a map file mismatch
-        Dim l_read_valid As Boolean
         ' A list that needs refactoring is refactored with the client ID before the grid is bound.
         ' An Invalid Mapping error is reported once the list is repaired.
         If m_d_preset_number_list.RefactorRequired() Then
@@ -423,8 +421,8 @@ Partial Public Class frmConfig
         Dim l_error_list As New ConfigErrorCollection
 
         ' Busy ON time
-        numBusyOnTime.Minimum = 0
-        numBusyOnTime.Maximum = 9999
+        numBusyOnTime.Minimum = DSystemSettings.CADENCETIME_MIN
+        numBusyOnTime.Maximum = DSystemSettings.CADENCETIME_MAX
         ' A value accepted by IsValid_CadenceTime must also fit 0 to 9999, or Value throws. The
         ' defaults used in this method, 375, 375, 400, 200, 400 and 2000, all fit.
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.BusyOnTime) Then
@@ -432,77 +430,77 @@ Partial Public Class frmConfig
             numBusyOnTime.Value = m_d_system_settings.BusyOnTime
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.BusyOnTime = 375
+            m_d_system_settings.BusyOnTime = DSystemSettings.DEFAULT_BUSYONTIME
             numBusyOnTime.Value = m_d_system_settings.BusyOnTime
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblBusyOnTime.Text, Nothing))
         End If
 
         ' Busy OFF time
-        numBusyOffTime.Minimum = 0
-        numBusyOffTime.Maximum = 9999
+        numBusyOffTime.Minimum = DSystemSettings.CADENCETIME_MIN
+        numBusyOffTime.Maximum = DSystemSettings.CADENCETIME_MAX
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.BusyOffTime) Then
             ' Entry found
             numBusyOffTime.Value = m_d_system_settings.BusyOffTime
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.BusyOffTime = 375
+            m_d_system_settings.BusyOffTime = DSystemSettings.DEFAULT_BUSYOFFTIME
             numBusyOffTime.Value = m_d_system_settings.BusyOffTime
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblBusyOffTime.Text, Nothing))
         End If
 
         ' Ring ON time 1
-        numRingOnTime1.Minimum = 0
-        numRingOnTime1.Maximum = 9999
+        numRingOnTime1.Minimum = DSystemSettings.CADENCETIME_MIN
+        numRingOnTime1.Maximum = DSystemSettings.CADENCETIME_MAX
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.RingOnTime1) Then
             ' Entry found
             numRingOnTime1.Value = m_d_system_settings.RingOnTime1
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.RingOnTime1 = 400
+            m_d_system_settings.RingOnTime1 = DSystemSettings.DEFAULT_RINGONTIME1
             numRingOnTime1.Value = m_d_system_settings.RingOnTime1
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblRingOnTime1.Text, Nothing))
         End If
 
         ' Ring OFF time 1
-        numRingOffTime1.Minimum = 0
-        numRingOffTime1.Maximum = 9999
+        numRingOffTime1.Minimum = DSystemSettings.CADENCETIME_MIN
+        numRingOffTime1.Maximum = DSystemSettings.CADENCETIME_MAX
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.RingOffTime1) Then
             ' Entry found
             numRingOffTime1.Value = m_d_system_settings.RingOffTime1
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.RingOffTime1 = 200
+            m_d_system_settings.RingOffTime1 = DSystemSettings.DEFAULT_RINGOFFTIME1
             numRingOffTime1.Value = m_d_system_settings.RingOffTime1
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblRingOffTime1.Text, Nothing))
         End If
 
         ' Ring ON time 2
-        numRingOnTime2.Minimum = 0
-        numRingOnTime2.Maximum = 9999
+        numRingOnTime2.Minimum = DSystemSettings.CADENCETIME_MIN
+        numRingOnTime2.Maximum = DSystemSettings.CADENCETIME_MAX
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.RingOnTime2) Then
             ' Entry found
             numRingOnTime2.Value = m_d_system_settings.RingOnTime2
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.RingOnTime2 = 400
+            m_d_system_settings.RingOnTime2 = DSystemSettings.DEFAULT_RINGONTIME2
             numRingOnTime2.Value = m_d_system_settings.RingOnTime2
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblRingOnTime2.Text, Nothing))
         End If
 
         ' Ring OFF time 2
-        numRingOffTime2.Minimum = 0
-        numRingOffTime2.Maximum = 9999
+        numRingOffTime2.Minimum = DSystemSettings.CADENCETIME_MIN
+        numRingOffTime2.Maximum = DSystemSettings.CADENCETIME_MAX
         If DSystemSettings.IsValid_CadenceTime(m_d_system_settings.RingOffTime2) Then
             ' Entry found
             numRingOffTime2.Value = m_d_system_settings.RingOffTime2
         Else
             ' Entry invalid, so form list & write default value to dat file
-            m_d_system_settings.RingOffTime2 = 2000
+            m_d_system_settings.RingOffTime2 = DSystemSettings.DEFAULT_RINGOFFTIME2
             numRingOffTime2.Value = m_d_system_settings.RingOffTime2
             l_error_list.Add(New ConfigError(tabCadenceSettings.Text & " Tab", _
              "Invalid " & lblRingOffTime2.Text, Nothing))
@@ -533,7 +531,7 @@ Partial Public Class frmConfig
             End If
         Next
         ' Give the country code relevant to the user
-        Dim country As Integer = CType(m_d_system_settings.Country, Integer)
+        Dim country As Integer = m_d_system_settings.Country
 
         ' These six receive the default cadence of the user's country. Country is taken from the
         ' settings as it is and is not checked against m_count_country_tone.
@@ -606,7 +604,6 @@ Partial Public Class frmConfig
         Dim l_err_list As New ConfigErrorCollection
 
         ' Check for a map file mismatch
-        Dim l_read_valid As Boolean
         If m_d_phone_access_list.RefactorRequired() Then
             m_d_phone_access_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabPhoneAccess.Text & " Tab", "Invalid Mapping", Nothing))
@@ -659,7 +656,6 @@ Partial Public Class frmConfig
         Dim l_err_list As New ConfigErrorCollection
 
         ' Check for a map file mismatch
-        Dim l_read_valid As Boolean
         If m_d_txcvr_access_list.RefactorRequired() Then
             m_d_txcvr_access_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabTxcvrAccess.Text & " Tab", "Invalid Mapping", Nothing))
@@ -714,7 +710,6 @@ Partial Public Class frmConfig
         Dim l_err_list As New ConfigErrorCollection
 
         ' Check for a map file mismatch
-        Dim l_read_valid As Boolean
         If m_d_secure_key_list.RefactorRequired() Then
             m_d_secure_key_list.Refactor(m_d_client.ID)
             l_err_list.Add(New ConfigError(tabSecureKeys.Text & " Tab", "Invalid Mapping", Nothing))

@@ -2,8 +2,6 @@ Imports System.Data.SqlClient
 
 Imports DAL
 
-Imports Comms.ThirdpartyMods
-
 Imports Series_2000_Controls
 
 Imports Tools
@@ -147,23 +145,23 @@ Partial Public Class frmConfig
     End Function
 
     Private Sub dgChannels_AddItem()
-        Dim DChannel As DChannel
+        Dim d_channel As DChannel
         Dim DChannels As DChannelCollection
         Dim x As Integer
         Dim i As Integer
 
         ' create a dialog so the user can add a new entry
-        DChannel = m_d_channel_list.CreateDItem
-        DChannel.ClientID = m_d_client.ID
+        d_channel = m_d_channel_list.CreateDItem
+        d_channel.ClientID = m_d_client.ID
 
         DChannels = New DChannelCollection(m_d_channel_list.ConnectionString, m_d_client.ID)
-        DChannels.AddDItem(DChannel)
+        DChannels.AddDItem(d_channel)
 
         ' Picks the lowest channel number from 1 to 50 that is not yet used. The inner loop leaves
         ' early on a match, so i only reaches Count when x is free. With channels 1, 2 and 4 in
         ' use the new channel gets 3, and with an empty list it gets 1. If 1 to 50 are all taken,
         ' this loop assigns no number.
-        For x = 1 To 50
+        For x = DChannel.CHANNELNUMBER_MIN To DChannel.CHANNELNUMBER_MAX
             For i = 0 To Me.m_d_channel_list.Count() - 1
                 If (x = Me.m_d_channel_list.Item(i).ChannelNumber()) Then
                     Exit For
@@ -171,12 +169,12 @@ Partial Public Class frmConfig
             Next i
 
             If (i = Me.m_d_channel_list.Count()) Then
-                DChannel.ChannelNumber = x
+                d_channel.ChannelNumber = x
                 Exit For
             End If
         Next
 
-        Dim dialog As New frmChannel("Add Channel", frmChannel.ModeEnum.MODE_ADD, Me.m_d_channel_list, DChannels, DChannel)
+        Dim dialog As New frmChannel("Add Channel", frmChannel.ModeEnum.MODE_ADD, Me.m_d_channel_list, DChannels, d_channel)
         If (dialog.ShowDialog(Me) = DialogResult.OK) Then
             m_d_channel_list.PopulateDList()
             Me.dgChannels.DataSource = m_d_channel_list
@@ -184,7 +182,7 @@ Partial Public Class frmConfig
 
             ' Repopulating can move rows, so the new channel is found again by ID and selected.
             For i = 0 To (Me.m_d_channel_list.Count - 1)
-                If (Me.m_d_channel_list(i).ID() = DChannel.ID()) Then
+                If (Me.m_d_channel_list(i).ID() = d_channel.ID()) Then
                     Me.dgChannels.Select(i)
                 End If
             Next i
@@ -203,7 +201,7 @@ Partial Public Class frmConfig
         Else
             ' Cancel discards the item CreateDItem made for this dialog, so only a confirmed add
             ' keeps it.
-            DChannel.Delete()
+            d_channel.Delete()
         End If
 
         Me.dgChannels.Focus()
@@ -211,7 +209,7 @@ Partial Public Class frmConfig
 
     Private Sub dgChannels_EditSelectedItems()
         Dim DChannels As DChannelCollection
-        Dim DChannel As DChannel
+        Dim d_channel As DChannel
         Dim DChannelsAvailable As DChannelCollection
         Dim DChannelsUnavailable As DChannelCollection
         Dim i As Integer
@@ -232,8 +230,8 @@ Partial Public Class frmConfig
         ' Each reloaded row is reselected if its ID matches any edited channel. Exit For leaves
         ' only the inner loop.
         For i = 0 To (Me.m_d_channel_list.Count - 1)
-            For Each DChannel In DChannels
-                If (DChannel.ID() = Me.m_d_channel_list(i).ID()) Then
+            For Each d_channel In DChannels
+                If (d_channel.ID() = Me.m_d_channel_list(i).ID()) Then
                     Me.dgChannels.Select(i)
                     Exit For
                 End If
@@ -257,7 +255,7 @@ Partial Public Class frmConfig
 
     Private Sub dgChannels_DeleteSelectedItems()
         Dim DChannels As DChannelCollection
-        Dim DChannel As DChannel
+        Dim d_channel As DChannel
         Dim result As MsgBoxResult
         Dim message As String
         Dim DChannelsAvailable As DChannelCollection
@@ -281,8 +279,8 @@ Partial Public Class frmConfig
             ' event will be there to consume the event
             Me.dgChannels.CurrentRowIndex = 0
 
-            For Each DChannel In DChannels
-                DChannel.Delete()
+            For Each d_channel In DChannels
+                d_channel.Delete()
             Next
 
             m_d_channel_list.PopulateDList()
@@ -379,8 +377,8 @@ Partial Public Class frmConfig
 
     End Sub
 
-    Private Sub grpChannelInformation_Update(ByVal DChannel As DChannel)
-        If (DChannel Is Nothing) Then
+    Private Sub grpChannelInformation_Update(ByVal d_channel As DChannel)
+        If (d_channel Is Nothing) Then
             Me.lblChannelInfo.Text = String.Empty
             Me.lblRxFrequencyInfo.Text = String.Empty
             Me.lblTxFrequencyInfo.Text = String.Empty
@@ -388,21 +386,21 @@ Partial Public Class frmConfig
             Me.lblPowerSettingInfo.Text = String.Empty
             Me.lblSelcallFormatInfo.Text = String.Empty
         Else
-            Me.lblChannelInfo.Text = DChannel.ChannelNumber.ToString()
+            Me.lblChannelInfo.Text = d_channel.ChannelNumber.ToString()
             ' Frequencies are divided by 1000 and shown in kHz: 7250000 shows as "7,250.000 kHz"
             ' and 1500 as "1.500 kHz".
-            Me.lblRxFrequencyInfo.Text = String.Format("{0:#,###0.000} kHz", DChannel.RXFrequency / 1000.0R)
+            Me.lblRxFrequencyInfo.Text = String.Format("{0:#,###0.000} kHz", d_channel.RXFrequency / 1000.0R)
 
             ' A TX frequency of 0 is shown as Disabled instead of a frequency.
-            If (DChannel.TXFrequency <> 0) Then
-                Me.lblTxFrequencyInfo.Text = String.Format("{0:#,###0.000} kHz", DChannel.TXFrequency / 1000.0R)
+            If (d_channel.TXFrequency <> 0) Then
+                Me.lblTxFrequencyInfo.Text = String.Format("{0:#,###0.000} kHz", d_channel.TXFrequency / 1000.0R)
             Else
                 Me.lblTxFrequencyInfo.Text = "Disabled"
             End If
 
-            Me.lblOperatingModeInfo.Text = DChannel.ModeEnumToString(DChannel.Mode)
-            Me.lblPowerSettingInfo.Text = DChannel.PowerEnumToString(DChannel.PowerSelect)
-            Me.lblSelcallFormatInfo.Text = DChannel.SelcallTypeEnumToString(DChannel.SelcallType)
+            Me.lblOperatingModeInfo.Text = DChannel.ModeEnumToString(d_channel.Mode)
+            Me.lblPowerSettingInfo.Text = DChannel.PowerEnumToString(d_channel.PowerSelect)
+            Me.lblSelcallFormatInfo.Text = DChannel.SelcallTypeEnumToString(d_channel.SelcallType)
         End If
     End Sub
 
@@ -412,18 +410,18 @@ Partial Public Class frmConfig
 
     Private Sub ScanChannels_Add()
         ' Append selected Channels to the Scan Table.
-        Dim DScanTableElement As DScanTableElement
+        Dim d_scan_table_element As DScanTableElement
         Dim DChannelsAvailable As DChannelCollection
-        Dim DChannel As DChannel
+        Dim d_channel As DChannel
 
         DChannelsAvailable = New DChannelCollection(m_d_channel_list.ConnectionString, m_d_client.ID())
-        For Each DChannel In Me.lstChannelsAvailable.SelectedItems
-            DScanTableElement = Me.m_d_scan_table_element_list.CreateDItem()
-            DScanTableElement.ClientID = Me.m_d_client.ID()
+        For Each d_channel In Me.lstChannelsAvailable.SelectedItems
+            d_scan_table_element = Me.m_d_scan_table_element_list.CreateDItem()
+            d_scan_table_element.ClientID = Me.m_d_client.ID()
             ' Scan table elements refer to channels by ChannelNumber, not by ID.
-            DScanTableElement.ChannelNumber = DChannel.ChannelNumber()
+            d_scan_table_element.ChannelNumber = d_channel.ChannelNumber()
 
-            DChannelsAvailable.AddDItem(DChannel)
+            DChannelsAvailable.AddDItem(d_channel)
         Next
 
         Me.m_d_scan_table_element_list.PopulateDList()
@@ -435,21 +433,21 @@ Partial Public Class frmConfig
 
     Private Sub ScanChannels_Remove()
         ' Mark selected Scan Table Elements for deletion.
-        Dim DScanTableElement As DScanTableElement
+        Dim d_scan_table_element As DScanTableElement
         Dim DChannelsUnavailable As DChannelCollection
-        Dim DChannel As DChannel
+        Dim d_channel As DChannel
 
         DChannelsUnavailable = New DChannelCollection(m_d_channel_list.ConnectionString, m_d_client.ID())
-        For Each DChannel In Me.lstChannelsUnavailable.SelectedItems
-            For Each DScanTableElement In Me.m_d_scan_table_element_list
+        For Each d_channel In Me.lstChannelsUnavailable.SelectedItems
+            For Each d_scan_table_element In Me.m_d_scan_table_element_list
                 ' Only Unchanged or Added elements are matched, so elements already marked deleted
                 ' are skipped. At most one element is deleted per selected channel, and the inner
                 ' loop ends right after the Delete.
-                Select Case (DScanTableElement.DataRowState())
+                Select Case (d_scan_table_element.DataRowState())
                     Case DataRowState.Unchanged, DataRowState.Added
-                        If (DScanTableElement.ChannelNumber() = DChannel.ChannelNumber()) Then
-                            DScanTableElement.Delete()
-                            DChannelsUnavailable.AddDItem(DChannel)
+                        If (d_scan_table_element.ChannelNumber() = d_channel.ChannelNumber()) Then
+                            d_scan_table_element.Delete()
+                            DChannelsUnavailable.AddDItem(d_channel)
                             Exit For
                         End If
                 End Select

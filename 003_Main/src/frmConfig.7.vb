@@ -807,7 +807,7 @@ Partial Public Class frmConfig
 
         For i As Integer = 0 To m_d_phone_access_list.Count - 1
             If dgPhoneAccess.IsSelected(i) Then
-                c.AddDItem(DirectCast(m_d_phone_access_list(i), DAccessItemBase))
+                c.AddDItem(m_d_phone_access_list(i))
             End If
         Next
 

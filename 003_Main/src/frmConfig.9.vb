@@ -1,6 +1,3 @@
-Imports CommsInterface
-Imports CommsInterface.BaseComms
-Imports CommsInterface.PortComms
 Imports DAL
 
 Partial Public Class frmConfig
@@ -366,7 +363,7 @@ Partial Public Class frmConfig
                     Me.tabChannels.Text & " Tab", _
                     "Invalid Channel Number", _
                     String.Format("Channel Number {0} must be between {1} and {2}", _
-                    """" & d_channel.ChannelNumber & """", 1, 50)))
+                    """" & d_channel.ChannelNumber & """", DChannel.CHANNELNUMBER_MIN, DChannel.CHANNELNUMBER_MAX)))
             End If
             If Not DChannel.IsValid_RxFrequency(d_channel.RXFrequency) Then
                 error_list.Add(New ConfigError( _

@@ -140,10 +140,6 @@ Partial Public Class frmConfig
     ''' </summary>
     Private m_ini_manager As Tools.IniManager
     ''' <summary>
-    ''' Has no initializer, so it is Nothing until assigned.
-    ''' </summary>
-    Private m_dll As MemoryMap
-    ''' <summary>
     ''' Has no initializer, so it is Nothing until assigned, not an empty string. A test for an
     ''' empty value must also handle Nothing.
     ''' </summary>

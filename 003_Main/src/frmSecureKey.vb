@@ -1,7 +1,6 @@
 Imports Series_2000_Controls
 Imports Tools
 Imports DAL
-Imports System.Security
 
 Public Class frmSecureKey
 
@@ -70,12 +69,12 @@ Public Class frmSecureKey
             If numKey.Enabled Then
                 Return numKey.Value
             End If
-            Return -1
+            Return DSecureKeyItem.KEY_NA
         End Get
         Set(ByVal s As Integer)
             ' Setting Checked also raises CheckedChanged, which syncs numKey.Enabled; the explicit
             ' Enabled lines keep the same state.
-            If s = -1 Then
+            If s = DSecureKeyItem.KEY_NA Then
                 chkSecureCallIDEnabled.Checked = False
                 numKey.Enabled = False
             Else
@@ -104,7 +103,7 @@ Public Class frmSecureKey
     Private Sub numKey_UpdatingText(ByRef Text As String) Handles numKey.UpdatingText
         ' Key reads -1 whenever numKey is disabled, so the field shows blank instead of a stale
         ' number.
-        If Me.Key = -1 Then
+        If Me.Key = DSecureKeyItem.KEY_NA Then
             Text = ""
         End If
     End Sub

@@ -49,9 +49,9 @@ Public Class frmSecureKey_Edit
         numEndID.Minimum = 0
         numEndID.Maximum = 10 ^ m_d_key_default.IDLength - 1
         numEndID.ValueLength = m_d_key_default.IDLength
-        numKey.Minimum = 0
-        numKey.Maximum = 10 ^ 4 - 1
-        numKey.ValueLength = 4
+        numKey.Minimum = DAL.DSecureKeyItem.KEY_MIN
+        numKey.Maximum = DAL.DSecureKeyItem.KEY_MAX
+        numKey.ValueLength = DAL.DSecureKeyItem.KEY_LENGTH
 
         ' set default values
         Me.StartID = m_d_key_default.StartID

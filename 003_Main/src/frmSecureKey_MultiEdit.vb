@@ -22,13 +22,13 @@ Public Class frmSecureKey_MultiEdit
     ''' <summary>
     ''' Disabled ID fields show blank instead of the default item's value.
     ''' </summary>
-    Private Sub frmAccess_MultiEdit_UpdatingText_numStartID(ByRef Text As String) Handles MyBase.UpdatingText_numStartID
+    Private Sub frmSecureKey_MultiEdit_UpdatingText_numStartID(ByRef Text As String) Handles MyBase.UpdatingText_numStartID
         If numStartID.Enabled = False Then
             Text = String.Empty
         End If
     End Sub
 
-    Private Sub frmAccess_MultiEdit_UpdatingText_numEndID(ByRef Text As String) Handles MyBase.UpdatingText_numEndID
+    Private Sub frmSecureKey_MultiEdit_UpdatingText_numEndID(ByRef Text As String) Handles MyBase.UpdatingText_numEndID
         If numEndID.Enabled = False Then
             Text = String.Empty
         End If
@@ -74,13 +74,13 @@ Public Class frmSecureKey_MultiEdit
         If c.Enabled = False Then c.Enabled = True
     End Sub
 
-    Private Sub frmAccess_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSecureKey_MultiEdit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If Me.DesignMode = True Then Exit Sub
 
         ' configure controls
-        numKey.Minimum = 0
-        numKey.Maximum = 10 ^ 4 - 1
-        numKey.ValueLength = 4
+        numKey.Minimum = DAL.DSecureKeyItem.KEY_MIN
+        numKey.Maximum = DAL.DSecureKeyItem.KEY_MAX
+        numKey.ValueLength = DAL.DSecureKeyItem.KEY_LENGTH
 
         ' The start and end ID fields are disabled (cannot be edited);
         ' the key group is disabled when the selected items have different keys.

@@ -332,7 +332,7 @@ Public MustInherit Class ComTransport
                 Else
                     Return TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT
                 End If
-            Catch CancellationException As CancellationException
+            Catch ex As CancellationException
                 Return TransportResultEnum.TRANSPORTRESULT_CANCELLED
             Catch ex As Exception
                 Return TransportResultEnum.TRANSPORTRESULT_ERROR
@@ -419,7 +419,7 @@ Public MustInherit Class ComTransport
             Else
                 Return TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT
             End If
-        Catch CancellationException As CancellationException
+        Catch ex As CancellationException
             Return TransportResultEnum.TRANSPORTRESULT_CANCELLED
         Catch ex As Exception
             Return TransportResultEnum.TRANSPORTRESULT_ERROR
@@ -469,7 +469,7 @@ Public MustInherit Class ComTransport
             Loop While WaitTime_ms <= 0 OrElse TimeToWait <> 0
 
             Return TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT
-        Catch CancellationException As CancellationException
+        Catch ex As CancellationException
             Return TransportResultEnum.TRANSPORTRESULT_CANCELLED
         Catch ex As Exception
             Return TransportResultEnum.TRANSPORTRESULT_ERROR
@@ -502,7 +502,7 @@ Public MustInherit Class ComTransport
             Loop While WaitTime_ms <= 0 OrElse TimeToWait <> 0
 
             Return TransportResultEnum.TRANSPORTRESULT_ERROR_TIMEOUT
-        Catch CancellationException As CancellationException
+        Catch ex As CancellationException
             Return TransportResultEnum.TRANSPORTRESULT_CANCELLED
         Catch ex As Exception
             Return TransportResultEnum.TRANSPORTRESULT_ERROR
